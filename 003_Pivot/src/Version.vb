@@ -1,0 +1,3 @@
+Public Class Version
+    Public Const Build = "25"
+End Class
