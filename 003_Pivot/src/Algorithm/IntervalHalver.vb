@@ -27,20 +27,20 @@ Namespace Algorithm
             Get
                 ' Rounded to a multiple of MinStep, to even: Bottom 0, Top 10, MinStep 2 gives 5/2
                 ' = 2.5, then 2, so 4.
-                Dim ReturnValue As Double = Math.Round(Me.CurrentUnrounded / _MinStep) * _MinStep
+                Dim ReturnValue As Double = System.Math.Round(Me.CurrentUnrounded / _MinStep) * _MinStep
                 Return ReturnValue
             End Get
         End Property
 
         ReadOnly Property Top() As Double
             Get
-                Return Math.Round(_Top / _MinStep) * _MinStep
+                Return System.Math.Round(_Top / _MinStep) * _MinStep
             End Get
         End Property
 
         ReadOnly Property Bottom() As Double
             Get
-                Return Math.Round(_Bottom / _MinStep) * _MinStep
+                Return System.Math.Round(_Bottom / _MinStep) * _MinStep
             End Get
         End Property
 
@@ -53,7 +53,7 @@ Namespace Algorithm
 
         Function AtEnd() As Boolean
             ' With MinStep 0 this is never true, and the rounded properties divide by zero.
-            Dim TooSmallForHalving As Boolean = Math.Abs(_Top - _Bottom) < _MinStep
+            Dim TooSmallForHalving As Boolean = System.Math.Abs(_Top - _Bottom) < _MinStep
             Return TooSmallForHalving
         End Function
 
