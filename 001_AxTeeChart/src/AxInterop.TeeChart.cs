@@ -7,7 +7,7 @@ namespace AxTeeChart {
     [System.Windows.Forms.AxHost.ClsidAttribute("{536600d3-70fe-4c50-92fb-640f6bfc49ad}")]
     [System.ComponentModel.DesignTimeVisibleAttribute(true)]
     [System.ComponentModel.DefaultEventAttribute("OnAfterDraw")]
-    public class AxTChart : System.Windows.Forms.AxHost {
+    public class AxTChart : AxHost {
         
         /// <summary>
         /// The component's main interface, null until AttachInterfaces succeeds. Every property and
@@ -27,7 +27,7 @@ namespace AxTeeChart {
         /// Open connection from the component's event source to eventMulticaster; made in
         /// CreateSink and released by Disconnect in DetachSink.
         /// </summary>
-        private System.Windows.Forms.AxHost.ConnectionPointCookie cookie;
+        private AxHost.ConnectionPointCookie cookie;
         
         /// <summary>
         /// Handler list behind OnKeyUp. Each public event below has one such field, null while no
@@ -1862,7 +1862,7 @@ namespace AxTeeChart {
                 // ocx is null or the component offers no such connection point, the constructor
                 // throws, the catch below absorbs it, and cookie keeps whatever value it had
                 // before.
-                this.cookie = new System.Windows.Forms.AxHost.ConnectionPointCookie(this.ocx, this.eventMulticaster, typeof(TeeChart.ITChartEvents));
+                this.cookie = new AxHost.ConnectionPointCookie(this.ocx, this.eventMulticaster, typeof(TeeChart.ITChartEvents));
             }
             catch (System.Exception ) {
             }
@@ -2438,4 +2438,963 @@ namespace AxTeeChart {
             }
         }
     }
+}
+
+namespace AxTeeChart {
+
+    #region EVENT_DELEGATES
+
+    public delegate void ITChartEvents_OnKeyUpEventHandler(object sender, ITChartEvents_OnKeyUpEvent e);
+
+    public class ITChartEvents_OnKeyUpEvent {
+        
+        public int keyCode;
+        
+        public TeeChart.EShiftState shift;
+        
+        public ITChartEvents_OnKeyUpEvent(int keyCode, TeeChart.EShiftState shift) {
+            this.keyCode = keyCode;
+            this.shift = shift;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnKeyDownEventHandler(object sender, ITChartEvents_OnKeyDownEvent e);
+
+    public class ITChartEvents_OnKeyDownEvent {
+        
+        public int keyCode;
+        
+        public TeeChart.EShiftState shift;
+        
+        public ITChartEvents_OnKeyDownEvent(int keyCode, TeeChart.EShiftState shift) {
+            this.keyCode = keyCode;
+            this.shift = shift;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGaugeChangeEventHandler(object sender, ITChartEvents_OnGaugeChangeEvent e);
+
+    public class ITChartEvents_OnGaugeChangeEvent {
+        
+        public int seriesIndex;
+        
+        public double value;
+        
+        public ITChartEvents_OnGaugeChangeEvent(int seriesIndex, double value) {
+            this.seriesIndex = seriesIndex;
+            this.value = value;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnCompressFunctionGetDateEventHandler(object sender, ITChartEvents_OnCompressFunctionGetDateEvent e);
+
+    public class ITChartEvents_OnCompressFunctionGetDateEvent {
+        
+        public int functionIndex;
+        
+        public double value;
+        
+        public double date;
+        
+        public ITChartEvents_OnCompressFunctionGetDateEvent(int functionIndex, double value, double date) {
+            this.functionIndex = functionIndex;
+            this.value = value;
+            this.date = date;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnFunctionCalculateEventHandler(object sender, ITChartEvents_OnFunctionCalculateEvent e);
+
+    public class ITChartEvents_OnFunctionCalculateEvent {
+        
+        public int seriesIndex;
+        
+        public double x;
+        
+        public double y;
+        
+        public ITChartEvents_OnFunctionCalculateEvent(int seriesIndex, double x, double y) {
+            this.seriesIndex = seriesIndex;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGanttToolResizeBarEventHandler(object sender, ITChartEvents_OnGanttToolResizeBarEvent e);
+
+    public class ITChartEvents_OnGanttToolResizeBarEvent {
+        
+        public int toolIndex;
+        
+        public int valueIndex;
+        
+        public double startValue;
+        
+        public double endValue;
+        
+        public ITChartEvents_OnGanttToolResizeBarEvent(int toolIndex, int valueIndex, double startValue, double endValue) {
+            this.toolIndex = toolIndex;
+            this.valueIndex = valueIndex;
+            this.startValue = startValue;
+            this.endValue = endValue;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGanttToolDragBarEventHandler(object sender, ITChartEvents_OnGanttToolDragBarEvent e);
+
+    public class ITChartEvents_OnGanttToolDragBarEvent {
+        
+        public int toolIndex;
+        
+        public int valueIndex;
+        
+        public ITChartEvents_OnGanttToolDragBarEvent(int toolIndex, int valueIndex) {
+            this.toolIndex = toolIndex;
+            this.valueIndex = valueIndex;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnSeriesAnimationToolStepEventHandler(object sender, ITChartEvents_OnSeriesAnimationToolStepEvent e);
+
+    public class ITChartEvents_OnSeriesAnimationToolStepEvent {
+        
+        public int toolIndex;
+        
+        public int step;
+        
+        public ITChartEvents_OnSeriesAnimationToolStepEvent(int toolIndex, int step) {
+            this.toolIndex = toolIndex;
+            this.step = step;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnSeriesContourBeforeDrawLevelEventHandler(object sender, ITChartEvents_OnSeriesContourBeforeDrawLevelEvent e);
+
+    public class ITChartEvents_OnSeriesContourBeforeDrawLevelEvent {
+        
+        public int seriesIndex;
+        
+        public int levelIndex;
+        
+        public ITChartEvents_OnSeriesContourBeforeDrawLevelEvent(int seriesIndex, int levelIndex) {
+            this.seriesIndex = seriesIndex;
+            this.levelIndex = levelIndex;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnMouseLeaveSeriesEventHandler(object sender, ITChartEvents_OnMouseLeaveSeriesEvent e);
+
+    public class ITChartEvents_OnMouseLeaveSeriesEvent {
+        
+        public int seriesIndex;
+        
+        public ITChartEvents_OnMouseLeaveSeriesEvent(int seriesIndex) {
+            this.seriesIndex = seriesIndex;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnMouseEnterSeriesEventHandler(object sender, ITChartEvents_OnMouseEnterSeriesEvent e);
+
+    public class ITChartEvents_OnMouseEnterSeriesEvent {
+        
+        public int seriesIndex;
+        
+        public ITChartEvents_OnMouseEnterSeriesEvent(int seriesIndex) {
+            this.seriesIndex = seriesIndex;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnSeriesBeforeAddEventHandler(object sender, ITChartEvents_OnSeriesBeforeAddEvent e);
+
+    public class ITChartEvents_OnSeriesBeforeAddEvent {
+        
+        public int seriesIndex;
+        
+        public bool moreValues;
+        
+        public ITChartEvents_OnSeriesBeforeAddEvent(int seriesIndex, bool moreValues) {
+            this.seriesIndex = seriesIndex;
+            this.moreValues = moreValues;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnCalendarSeriesChangeEventHandler(object sender, ITChartEvents_OnCalendarSeriesChangeEvent e);
+
+    public class ITChartEvents_OnCalendarSeriesChangeEvent {
+        
+        public int seriesIndex;
+        
+        public double value;
+        
+        public ITChartEvents_OnCalendarSeriesChangeEvent(int seriesIndex, double value) {
+            this.seriesIndex = seriesIndex;
+            this.value = value;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnCursorToolChangeEventHandler(object sender, ITChartEvents_OnCursorToolChangeEvent e);
+
+    public class ITChartEvents_OnCursorToolChangeEvent {
+        
+        public int toolIndex;
+        
+        public int x;
+        
+        public int y;
+        
+        public double xValue;
+        
+        public double yValue;
+        
+        public int seriesIndex;
+        
+        public int valueIndex;
+        
+        public ITChartEvents_OnCursorToolChangeEvent(int toolIndex, int x, int y, double xValue, double yValue, int seriesIndex, int valueIndex) {
+            this.toolIndex = toolIndex;
+            this.x = x;
+            this.y = y;
+            this.xValue = xValue;
+            this.yValue = yValue;
+            this.seriesIndex = seriesIndex;
+            this.valueIndex = valueIndex;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnMarkTipToolGetTextEventHandler(object sender, ITChartEvents_OnMarkTipToolGetTextEvent e);
+
+    public class ITChartEvents_OnMarkTipToolGetTextEvent {
+        
+        public int toolIndex;
+        
+        public string text;
+        
+        public ITChartEvents_OnMarkTipToolGetTextEvent(int toolIndex, string text) {
+            this.toolIndex = toolIndex;
+            this.text = text;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnSeriesAfterDrawValuesEventHandler(object sender, ITChartEvents_OnSeriesAfterDrawValuesEvent e);
+
+    public class ITChartEvents_OnSeriesAfterDrawValuesEvent {
+        
+        public int seriesIndex;
+        
+        public ITChartEvents_OnSeriesAfterDrawValuesEvent(int seriesIndex) {
+            this.seriesIndex = seriesIndex;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnSeriesBeforeDrawValuesEventHandler(object sender, ITChartEvents_OnSeriesBeforeDrawValuesEvent e);
+
+    public class ITChartEvents_OnSeriesBeforeDrawValuesEvent {
+        
+        public int seriesIndex;
+        
+        public ITChartEvents_OnSeriesBeforeDrawValuesEvent(int seriesIndex) {
+            this.seriesIndex = seriesIndex;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGetSeriesContourLevelEventHandler(object sender, ITChartEvents_OnGetSeriesContourLevelEvent e);
+
+    public class ITChartEvents_OnGetSeriesContourLevelEvent {
+        
+        public int seriesIndex;
+        
+        public int levelIndex;
+        
+        public double levelValue;
+        
+        public uint color;
+        
+        public ITChartEvents_OnGetSeriesContourLevelEvent(int seriesIndex, int levelIndex, double levelValue, uint color) {
+            this.seriesIndex = seriesIndex;
+            this.levelIndex = levelIndex;
+            this.levelValue = levelValue;
+            this.color = color;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGetSeriesPointerStyleEventHandler(object sender, ITChartEvents_OnGetSeriesPointerStyleEvent e);
+
+    public class ITChartEvents_OnGetSeriesPointerStyleEvent {
+        
+        public int seriesIndex;
+        
+        public int valueIndex;
+        
+        public int style;
+        
+        public ITChartEvents_OnGetSeriesPointerStyleEvent(int seriesIndex, int valueIndex, int style) {
+            this.seriesIndex = seriesIndex;
+            this.valueIndex = valueIndex;
+            this.style = style;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGetSeriesMarkEventHandler(object sender, ITChartEvents_OnGetSeriesMarkEvent e);
+
+    public class ITChartEvents_OnGetSeriesMarkEvent {
+        
+        public int seriesIndex;
+        
+        public int valueIndex;
+        
+        public string markText;
+        
+        public ITChartEvents_OnGetSeriesMarkEvent(int seriesIndex, int valueIndex, string markText) {
+            this.seriesIndex = seriesIndex;
+            this.valueIndex = valueIndex;
+            this.markText = markText;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnDatabaseRecordEventHandler(object sender, ITChartEvents_OnDatabaseRecordEvent e);
+
+    public class ITChartEvents_OnDatabaseRecordEvent {
+        
+        public int seriesIndex;
+        
+        public int index;
+        
+        public bool stop;
+        
+        public ITChartEvents_OnDatabaseRecordEvent(int seriesIndex, int index, bool stop) {
+            this.seriesIndex = seriesIndex;
+            this.index = index;
+            this.stop = stop;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGetLegendTextEventHandler(object sender, ITChartEvents_OnGetLegendTextEvent e);
+
+    public class ITChartEvents_OnGetLegendTextEvent {
+        
+        public int legendStyle;
+        
+        public int index;
+        
+        public string legendText;
+        
+        public ITChartEvents_OnGetLegendTextEvent(int legendStyle, int index, string legendText) {
+            this.legendStyle = legendStyle;
+            this.index = index;
+            this.legendText = legendText;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGetLegendPosEventHandler(object sender, ITChartEvents_OnGetLegendPosEvent e);
+
+    public class ITChartEvents_OnGetLegendPosEvent {
+        
+        public int itemIndex;
+        
+        public int x;
+        
+        public int y;
+        
+        public int xColor;
+        
+        public ITChartEvents_OnGetLegendPosEvent(int itemIndex, int x, int y, int xColor) {
+            this.itemIndex = itemIndex;
+            this.x = x;
+            this.y = y;
+            this.xColor = xColor;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnAllowScrollEventHandler(object sender, ITChartEvents_OnAllowScrollEvent e);
+
+    public class ITChartEvents_OnAllowScrollEvent {
+        
+        public int axis;
+        
+        public double aMin;
+        
+        public double aMax;
+        
+        public bool allowScroll;
+        
+        public ITChartEvents_OnAllowScrollEvent(int axis, double aMin, double aMax, bool allowScroll) {
+            this.axis = axis;
+            this.aMin = aMin;
+            this.aMax = aMax;
+            this.allowScroll = allowScroll;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnMouseUpEventHandler(object sender, ITChartEvents_OnMouseUpEvent e);
+
+    public class ITChartEvents_OnMouseUpEvent {
+        
+        public TeeChart.EMouseButton button;
+        
+        public TeeChart.EShiftState shift;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnMouseUpEvent(TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnMouseMoveEventHandler(object sender, ITChartEvents_OnMouseMoveEvent e);
+
+    public class ITChartEvents_OnMouseMoveEvent {
+        
+        public TeeChart.EShiftState shift;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnMouseMoveEvent(TeeChart.EShiftState shift, int x, int y) {
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnMouseDownEventHandler(object sender, ITChartEvents_OnMouseDownEvent e);
+
+    public class ITChartEvents_OnMouseDownEvent {
+        
+        public TeeChart.EMouseButton button;
+        
+        public TeeChart.EShiftState shift;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnMouseDownEvent(TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGetNextAxisLabelEventHandler(object sender, ITChartEvents_OnGetNextAxisLabelEvent e);
+
+    public class ITChartEvents_OnGetNextAxisLabelEvent {
+        
+        public int axis;
+        
+        public int labelIndex;
+        
+        public double labelValue;
+        
+        public bool stop;
+        
+        public ITChartEvents_OnGetNextAxisLabelEvent(int axis, int labelIndex, double labelValue, bool stop) {
+            this.axis = axis;
+            this.labelIndex = labelIndex;
+            this.labelValue = labelValue;
+            this.stop = stop;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGetLegendRectEventHandler(object sender, ITChartEvents_OnGetLegendRectEvent e);
+
+    public class ITChartEvents_OnGetLegendRectEvent {
+        
+        public int left;
+        
+        public int top;
+        
+        public int right;
+        
+        public int bottom;
+        
+        public ITChartEvents_OnGetLegendRectEvent(int left, int top, int right, int bottom) {
+            this.left = left;
+            this.top = top;
+            this.right = right;
+            this.bottom = bottom;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnGetAxisLabelEventHandler(object sender, ITChartEvents_OnGetAxisLabelEvent e);
+
+    public class ITChartEvents_OnGetAxisLabelEvent {
+        
+        public int axis;
+        
+        public int seriesIndex;
+        
+        public int valueIndex;
+        
+        public string labelText;
+        
+        public ITChartEvents_OnGetAxisLabelEvent(int axis, int seriesIndex, int valueIndex, string labelText) {
+            this.axis = axis;
+            this.seriesIndex = seriesIndex;
+            this.valueIndex = valueIndex;
+            this.labelText = labelText;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnEndDragEventHandler(object sender, ITChartEvents_OnEndDragEvent e);
+
+    public class ITChartEvents_OnEndDragEvent {
+        
+        public object target;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnEndDragEvent(object target, int x, int y) {
+            this.target = target;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnDragOverEventHandler(object sender, ITChartEvents_OnDragOverEvent e);
+
+    public class ITChartEvents_OnDragOverEvent {
+        
+        public object source;
+        
+        public int x;
+        
+        public int y;
+        
+        public int state;
+        
+        public bool accept;
+        
+        public ITChartEvents_OnDragOverEvent(object source, int x, int y, int state, bool accept) {
+            this.source = source;
+            this.x = x;
+            this.y = y;
+            this.state = state;
+            this.accept = accept;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnDragDropEventHandler(object sender, ITChartEvents_OnDragDropEvent e);
+
+    public class ITChartEvents_OnDragDropEvent {
+        
+        public object source;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnDragDropEvent(object source, int x, int y) {
+            this.source = source;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnClickSeriesEventHandler(object sender, ITChartEvents_OnClickSeriesEvent e);
+
+    public class ITChartEvents_OnClickSeriesEvent {
+        
+        public int seriesIndex;
+        
+        public int valueIndex;
+        
+        public TeeChart.EMouseButton button;
+        
+        public TeeChart.EShiftState shift;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnClickSeriesEvent(int seriesIndex, int valueIndex, TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            this.seriesIndex = seriesIndex;
+            this.valueIndex = valueIndex;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnClickLegendEventHandler(object sender, ITChartEvents_OnClickLegendEvent e);
+
+    public class ITChartEvents_OnClickLegendEvent {
+        
+        public TeeChart.EMouseButton button;
+        
+        public TeeChart.EShiftState shift;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnClickLegendEvent(TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnClickBackgroundEventHandler(object sender, ITChartEvents_OnClickBackgroundEvent e);
+
+    public class ITChartEvents_OnClickBackgroundEvent {
+        
+        public TeeChart.EMouseButton button;
+        
+        public TeeChart.EShiftState shift;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnClickBackgroundEvent(TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    public delegate void ITChartEvents_OnClickAxisEventHandler(object sender, ITChartEvents_OnClickAxisEvent e);
+
+    public class ITChartEvents_OnClickAxisEvent {
+        
+        public int axis;
+        
+        public TeeChart.EMouseButton button;
+        
+        public TeeChart.EShiftState shift;
+        
+        public int x;
+        
+        public int y;
+        
+        public ITChartEvents_OnClickAxisEvent(int axis, TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            this.axis = axis;
+            this.button = button;
+            this.shift = shift;
+            this.x = x;
+            this.y = y;
+        }
+    }
+    
+    #endregion
+
+    #region EVENT_MULTICASTERS
+
+    /// <summary>
+    /// The sink joined to the chart's connection point. Each callback becomes the matching event
+    /// on the parent wrapper, with the wrapper as sender.
+    /// </summary>
+    public class AxTChartEventMulticaster : TeeChart.ITChartEvents {
+        
+        private AxTChart parent;
+        
+        public AxTChartEventMulticaster(AxTChart parent) {
+            this.parent = parent;
+        }
+        
+        public virtual void OnKeyUp(int keyCode, TeeChart.EShiftState shift) {
+            ITChartEvents_OnKeyUpEvent onEvent = new ITChartEvents_OnKeyUpEvent(keyCode, shift);
+            this.parent.RaiseOnOnKeyUp(this.parent, onEvent);
+        }
+        
+        public virtual void OnKeyDown(int keyCode, TeeChart.EShiftState shift) {
+            ITChartEvents_OnKeyDownEvent onEvent = new ITChartEvents_OnKeyDownEvent(keyCode, shift);
+            this.parent.RaiseOnOnKeyDown(this.parent, onEvent);
+        }
+        
+        public virtual void OnBeforePrint() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnBeforePrint(this.parent, onEvent);
+        }
+        
+        public virtual void OnNearestToolChange() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnNearestToolChange(this.parent, onEvent);
+        }
+        
+        public virtual void OnGaugeChange(int seriesIndex, double value) {
+            ITChartEvents_OnGaugeChangeEvent onEvent = new ITChartEvents_OnGaugeChangeEvent(seriesIndex, value);
+            this.parent.RaiseOnOnGaugeChange(this.parent, onEvent);
+        }
+        
+        public virtual void OnCompressFunctionGetDate(int functionIndex, double value, double date) {
+            ITChartEvents_OnCompressFunctionGetDateEvent onEvent = new ITChartEvents_OnCompressFunctionGetDateEvent(functionIndex, value, date);
+            this.parent.RaiseOnOnCompressFunctionGetDate(this.parent, onEvent);
+        }
+        
+        public virtual void OnFunctionCalculate(int seriesIndex, double x, double y) {
+            ITChartEvents_OnFunctionCalculateEvent onEvent = new ITChartEvents_OnFunctionCalculateEvent(seriesIndex, x, y);
+            this.parent.RaiseOnOnFunctionCalculate(this.parent, onEvent);
+        }
+        
+        public virtual void OnGanttToolResizeBar(int toolIndex, int valueIndex, double startValue, double endValue) {
+            ITChartEvents_OnGanttToolResizeBarEvent onEvent = new ITChartEvents_OnGanttToolResizeBarEvent(toolIndex, valueIndex, startValue, endValue);
+            this.parent.RaiseOnOnGanttToolResizeBar(this.parent, onEvent);
+        }
+        
+        public virtual void OnGanttToolDragBar(int toolIndex, int valueIndex) {
+            ITChartEvents_OnGanttToolDragBarEvent onEvent = new ITChartEvents_OnGanttToolDragBarEvent(toolIndex, valueIndex);
+            this.parent.RaiseOnOnGanttToolDragBar(this.parent, onEvent);
+        }
+        
+        public virtual void OnSeriesAnimationToolStep(int toolIndex, int step) {
+            ITChartEvents_OnSeriesAnimationToolStepEvent onEvent = new ITChartEvents_OnSeriesAnimationToolStepEvent(toolIndex, step);
+            this.parent.RaiseOnOnSeriesAnimationToolStep(this.parent, onEvent);
+        }
+        
+        public virtual void OnSeriesContourBeforeDrawLevel(int seriesIndex, int levelIndex) {
+            ITChartEvents_OnSeriesContourBeforeDrawLevelEvent onEvent = new ITChartEvents_OnSeriesContourBeforeDrawLevelEvent(seriesIndex, levelIndex);
+            this.parent.RaiseOnOnSeriesContourBeforeDrawLevel(this.parent, onEvent);
+        }
+        
+        public virtual void OnMouseLeaveSeries(int seriesIndex) {
+            ITChartEvents_OnMouseLeaveSeriesEvent onEvent = new ITChartEvents_OnMouseLeaveSeriesEvent(seriesIndex);
+            this.parent.RaiseOnOnMouseLeaveSeries(this.parent, onEvent);
+        }
+        
+        public virtual void OnMouseEnterSeries(int seriesIndex) {
+            ITChartEvents_OnMouseEnterSeriesEvent onEvent = new ITChartEvents_OnMouseEnterSeriesEvent(seriesIndex);
+            this.parent.RaiseOnOnMouseEnterSeries(this.parent, onEvent);
+        }
+        
+        public virtual void OnSeriesBeforeAdd(int seriesIndex, bool moreValues) {
+            ITChartEvents_OnSeriesBeforeAddEvent onEvent = new ITChartEvents_OnSeriesBeforeAddEvent(seriesIndex, moreValues);
+            this.parent.RaiseOnOnSeriesBeforeAdd(this.parent, onEvent);
+        }
+        
+        public virtual void OnCalendarSeriesChange(int seriesIndex, double value) {
+            ITChartEvents_OnCalendarSeriesChangeEvent onEvent = new ITChartEvents_OnCalendarSeriesChangeEvent(seriesIndex, value);
+            this.parent.RaiseOnOnCalendarSeriesChange(this.parent, onEvent);
+        }
+        
+        public virtual void OnDrawLineToolSelectLine() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnDrawLineToolSelectLine(this.parent, onEvent);
+        }
+        
+        public virtual void OnDrawLineToolDraggedLine() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnDrawLineToolDraggedLine(this.parent, onEvent);
+        }
+        
+        public virtual void OnDrawLineToolNewLine() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnDrawLineToolNewLine(this.parent, onEvent);
+        }
+        
+        public virtual void OnDrawLineToolLineDrag() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnDrawLineToolLineDrag(this.parent, onEvent);
+        }
+        
+        public virtual void OnCursorToolChange(int toolIndex, int x, int y, double xValue, double yValue, int seriesIndex, int valueIndex) {
+            ITChartEvents_OnCursorToolChangeEvent onEvent = new ITChartEvents_OnCursorToolChangeEvent(toolIndex, x, y, xValue, yValue, seriesIndex, valueIndex);
+            this.parent.RaiseOnOnCursorToolChange(this.parent, onEvent);
+        }
+        
+        public virtual void OnMarkTipToolGetText(int toolIndex, string text) {
+            ITChartEvents_OnMarkTipToolGetTextEvent onEvent = new ITChartEvents_OnMarkTipToolGetTextEvent(toolIndex, text);
+            this.parent.RaiseOnOnMarkTipToolGetText(this.parent, onEvent);
+        }
+        
+        public virtual void OnSeriesAfterDrawValues(int seriesIndex) {
+            ITChartEvents_OnSeriesAfterDrawValuesEvent onEvent = new ITChartEvents_OnSeriesAfterDrawValuesEvent(seriesIndex);
+            this.parent.RaiseOnOnSeriesAfterDrawValues(this.parent, onEvent);
+        }
+        
+        public virtual void OnSeriesBeforeDrawValues(int seriesIndex) {
+            ITChartEvents_OnSeriesBeforeDrawValuesEvent onEvent = new ITChartEvents_OnSeriesBeforeDrawValuesEvent(seriesIndex);
+            this.parent.RaiseOnOnSeriesBeforeDrawValues(this.parent, onEvent);
+        }
+        
+        public virtual void OnBeforeDrawChart() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnBeforeDrawChart(this.parent, onEvent);
+        }
+        
+        public virtual void OnGetSeriesContourLevel(int seriesIndex, int levelIndex, double levelValue, uint color) {
+            ITChartEvents_OnGetSeriesContourLevelEvent onEvent = new ITChartEvents_OnGetSeriesContourLevelEvent(seriesIndex, levelIndex, levelValue, color);
+            this.parent.RaiseOnOnGetSeriesContourLevel(this.parent, onEvent);
+        }
+        
+        public virtual void OnGetSeriesPointerStyle(int seriesIndex, int valueIndex, int style) {
+            ITChartEvents_OnGetSeriesPointerStyleEvent onEvent = new ITChartEvents_OnGetSeriesPointerStyleEvent(seriesIndex, valueIndex, style);
+            this.parent.RaiseOnOnGetSeriesPointerStyle(this.parent, onEvent);
+        }
+        
+        public virtual void OnGetSeriesMark(int seriesIndex, int valueIndex, string markText) {
+            ITChartEvents_OnGetSeriesMarkEvent onEvent = new ITChartEvents_OnGetSeriesMarkEvent(seriesIndex, valueIndex, markText);
+            this.parent.RaiseOnOnGetSeriesMark(this.parent, onEvent);
+        }
+        
+        public virtual void OnTimer() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnTimer(this.parent, onEvent);
+        }
+        
+        public virtual void OnDatabaseRecord(int seriesIndex, int index, bool stop) {
+            ITChartEvents_OnDatabaseRecordEvent onEvent = new ITChartEvents_OnDatabaseRecordEvent(seriesIndex, index, stop);
+            this.parent.RaiseOnOnDatabaseRecord(this.parent, onEvent);
+        }
+        
+        public virtual void OnGetLegendText(int legendStyle, int index, string legendText) {
+            ITChartEvents_OnGetLegendTextEvent onEvent = new ITChartEvents_OnGetLegendTextEvent(legendStyle, index, legendText);
+            this.parent.RaiseOnOnGetLegendText(this.parent, onEvent);
+        }
+        
+        public virtual void OnGetLegendPos(int itemIndex, int x, int y, int xColor) {
+            ITChartEvents_OnGetLegendPosEvent onEvent = new ITChartEvents_OnGetLegendPosEvent(itemIndex, x, y, xColor);
+            this.parent.RaiseOnOnGetLegendPos(this.parent, onEvent);
+        }
+        
+        public virtual void OnAllowScroll(int axis, double aMin, double aMax, bool allowScroll) {
+            ITChartEvents_OnAllowScrollEvent onEvent = new ITChartEvents_OnAllowScrollEvent(axis, aMin, aMax, allowScroll);
+            this.parent.RaiseOnOnAllowScroll(this.parent, onEvent);
+        }
+        
+        public virtual void OnZoom() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnZoom(this.parent, onEvent);
+        }
+        
+        public virtual void OnUndoZoom() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnUndoZoom(this.parent, onEvent);
+        }
+        
+        public virtual void OnStartDrag() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnStartDrag(this.parent, onEvent);
+        }
+        
+        public virtual void OnScroll() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnScroll(this.parent, onEvent);
+        }
+        
+        public virtual void OnResize() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnResize(this.parent, onEvent);
+        }
+        
+        public virtual void OnPageChange() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnPageChange(this.parent, onEvent);
+        }
+        
+        public virtual void OnMouseUp(TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            ITChartEvents_OnMouseUpEvent onEvent = new ITChartEvents_OnMouseUpEvent(button, shift, x, y);
+            this.parent.RaiseOnOnMouseUp(this.parent, onEvent);
+        }
+        
+        public virtual void OnMouseMove(TeeChart.EShiftState shift, int x, int y) {
+            ITChartEvents_OnMouseMoveEvent onEvent = new ITChartEvents_OnMouseMoveEvent(shift, x, y);
+            this.parent.RaiseOnOnMouseMove(this.parent, onEvent);
+        }
+        
+        public virtual void OnMouseDown(TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            ITChartEvents_OnMouseDownEvent onEvent = new ITChartEvents_OnMouseDownEvent(button, shift, x, y);
+            this.parent.RaiseOnOnMouseDown(this.parent, onEvent);
+        }
+        
+        public virtual void OnGetNextAxisLabel(int axis, int labelIndex, double labelValue, bool stop) {
+            ITChartEvents_OnGetNextAxisLabelEvent onEvent = new ITChartEvents_OnGetNextAxisLabelEvent(axis, labelIndex, labelValue, stop);
+            this.parent.RaiseOnOnGetNextAxisLabel(this.parent, onEvent);
+        }
+        
+        public virtual void OnGetLegendRect(int left, int top, int right, int bottom) {
+            ITChartEvents_OnGetLegendRectEvent onEvent = new ITChartEvents_OnGetLegendRectEvent(left, top, right, bottom);
+            this.parent.RaiseOnOnGetLegendRect(this.parent, onEvent);
+        }
+        
+        public virtual void OnGetAxisLabel(int axis, int seriesIndex, int valueIndex, string labelText) {
+            ITChartEvents_OnGetAxisLabelEvent onEvent = new ITChartEvents_OnGetAxisLabelEvent(axis, seriesIndex, valueIndex, labelText);
+            this.parent.RaiseOnOnGetAxisLabel(this.parent, onEvent);
+        }
+        
+        public virtual void OnExit() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnExit(this.parent, onEvent);
+        }
+        
+        public virtual void OnEnter() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnEnter(this.parent, onEvent);
+        }
+        
+        public virtual void OnEndDrag(object target, int x, int y) {
+            ITChartEvents_OnEndDragEvent onEvent = new ITChartEvents_OnEndDragEvent(target, x, y);
+            this.parent.RaiseOnOnEndDrag(this.parent, onEvent);
+        }
+        
+        public virtual void OnDragOver(object source, int x, int y, int state, bool accept) {
+            ITChartEvents_OnDragOverEvent onEvent = new ITChartEvents_OnDragOverEvent(source, x, y, state, accept);
+            this.parent.RaiseOnOnDragOver(this.parent, onEvent);
+        }
+        
+        public virtual void OnDragDrop(object source, int x, int y) {
+            ITChartEvents_OnDragDropEvent onEvent = new ITChartEvents_OnDragDropEvent(source, x, y);
+            this.parent.RaiseOnOnDragDrop(this.parent, onEvent);
+        }
+        
+        public virtual void OnDblClick() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnDblClick(this.parent, onEvent);
+        }
+        
+        public virtual void OnClickSeries(int seriesIndex, int valueIndex, TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            ITChartEvents_OnClickSeriesEvent onEvent = new ITChartEvents_OnClickSeriesEvent(seriesIndex, valueIndex, button, shift, x, y);
+            this.parent.RaiseOnOnClickSeries(this.parent, onEvent);
+        }
+        
+        public virtual void OnClickLegend(TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            ITChartEvents_OnClickLegendEvent onEvent = new ITChartEvents_OnClickLegendEvent(button, shift, x, y);
+            this.parent.RaiseOnOnClickLegend(this.parent, onEvent);
+        }
+        
+        public virtual void OnClickBackground(TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            ITChartEvents_OnClickBackgroundEvent onEvent = new ITChartEvents_OnClickBackgroundEvent(button, shift, x, y);
+            this.parent.RaiseOnOnClickBackground(this.parent, onEvent);
+        }
+        
+        public virtual void OnClickAxis(int axis, TeeChart.EMouseButton button, TeeChart.EShiftState shift, int x, int y) {
+            ITChartEvents_OnClickAxisEvent onEvent = new ITChartEvents_OnClickAxisEvent(axis, button, shift, x, y);
+            this.parent.RaiseOnOnClickAxis(this.parent, onEvent);
+        }
+        
+        public virtual void OnClick() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnClick(this.parent, onEvent);
+        }
+        
+        public virtual void OnBeforeDrawAxes() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnBeforeDrawAxes(this.parent, onEvent);
+        }
+        
+        public virtual void OnBeforeDrawSeries() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnBeforeDrawSeries(this.parent, onEvent);
+        }
+        
+        public virtual void OnAfterDraw() {
+            System.EventArgs onEvent = new System.EventArgs();
+            this.parent.RaiseOnOnAfterDraw(this.parent, onEvent);
+        }
+        
+    }
+
+    #endregion
 }

@@ -278,6 +278,8 @@ namespace AxTeeChart {
 
     #region EVENT_DELEGATES
 
+    public delegate void ITeeListBoxEvents_OnDblClickSeriesEventHandler(object sender, ITeeListBoxEvents_OnDblClickSeriesEvent e);
+
     /// <summary>
     /// Event data for a double-click, exposing the series index as a public field rather than a
     /// property.
