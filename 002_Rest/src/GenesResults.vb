@@ -342,8 +342,8 @@ Public Class GenesResults
         Dim results As New Hashtable
         Dim gene As Gene
         For Each gene In Me.Genes.NonEmpty()
-            Dim controlRows() As Integer = Me.Genes.GetRowsNoGapsForGene(RowType.Control, gene)
-            Dim sampleRows() As Integer = Me.Genes.GetRowsNoGapsForGene(RowType.Sample, gene)
+            Dim controlRows() As Integer = Me.Genes.GetRowsNoGapsForGene(Rest.Genes.RowType.Control, gene)
+            Dim sampleRows() As Integer = Me.Genes.GetRowsNoGapsForGene(Rest.Genes.RowType.Sample, gene)
             Dim controlCps() As Double = gene.ControlCps.Items
             Dim sampleCps() As Double = gene.SampleCps.Items
             Dim [set]() As Double

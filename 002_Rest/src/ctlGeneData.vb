@@ -24,6 +24,14 @@ Public Class ctlGeneData
         wrkSample.Height = wrkControl.Height
     End Sub
 #End Region
+    ''' <summary>
+    ''' Enter moves down a gene's column.
+    ''' </summary>
+    Private Sub SetEnterKeyMoveTo(ByVal Grids() As ctlFlexCellGrid)
+        For Each Grid As ctlFlexCellGrid In Grids
+            Grid.EnterKeyMoveTo = FlexCell.Grid.MoveToEnum.Down
+        Next
+    End Sub
 #Region "Loading the Genes Object"
     Public Property Genes() As Genes
         Get

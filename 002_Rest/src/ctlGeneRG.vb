@@ -141,7 +141,7 @@ Public Class ctlGeneRG
 
     End Sub
 
-    Private Sub wrkRGData_CellChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.CellChangeEventArgs)
+    Private Sub wrkRGData_CellChange(ByVal Sender As Object, ByVal e As FlexCell.Grid.CellChangeEventArgs) Handles wrkControl.CellChange, wrkSample.CellChange
         If _LoadingObject Then Exit Sub
         RecalculateEfficiency()
     End Sub
@@ -157,7 +157,7 @@ Public Class ctlGeneRG
         End Try
     End Sub
 
-    Private Sub wrkRGData_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub wrkRGData_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles wrkControl.Validating, wrkSample.Validating
         Try
             ValidateWorksheet(wrkControl)
             ValidateWorksheet(wrkSample)

@@ -408,6 +408,8 @@
         '
         Me.imlImages.ImageStream = CType(resources.GetObject("imlImages.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.imlImages.TransparentColor = System.Drawing.Color.Transparent
+        ' The image art is missing: three blank placeholder images stand for it.
+        Me.imlImages.Images.AddStrip(New System.Drawing.Bitmap(48, 16))
         Me.imlImages.Images.SetKeyName(0, "")
         Me.imlImages.Images.SetKeyName(1, "")
         Me.imlImages.Images.SetKeyName(2, "")

@@ -829,7 +829,7 @@ Public Class frmMain
     Private Sub teeChart_OnMouseDown(ByVal sender As Object, ByVal e As AxTeeChart.ITChartEvents_OnMouseDownEvent) Handles teeChart.OnMouseDown
 
         'Export chart as picture on right click
-        If e.button = TeeChart.EMouseButton.mbRight Then
+        If e.button = Global.TeeChart.EMouseButton.mbRight Then
             teeChart.Export.ShowExport()
         End If
 

@@ -1,0 +1,5 @@
+''' <summary>
+''' Shown while the results are being calculated.
+''' </summary>
+Public Class frmProgress
+End Class
