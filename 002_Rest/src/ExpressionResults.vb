@@ -49,9 +49,9 @@ Public Class ExpressionResults
             New ResultGrid.Column( _
             "Expression", 80, HorizontalAlignment.Right, AddressOf FormatExpression, 1), _
             New ResultGrid.Column( _
-            "Std. Error", 100, HorizontalAlignment.Right, AddressOf FormatExpressionRange, 1), _
+            "Std. Error", 100, HorizontalAlignment.Right, Nothing, 1), _
             New ResultGrid.Column( _
-            "95% C.I.", 100, HorizontalAlignment.Right, AddressOf FormatExpressionRange, 1), _
+            "95% C.I.", 100, HorizontalAlignment.Right, Nothing, 1), _
             New ResultGrid.Column( _
             "P(H1)", 60, HorizontalAlignment.Right, Nothing, 1), _
             New ResultGrid.Column( _
