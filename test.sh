@@ -4,7 +4,7 @@
 set -u
 cd "$(dirname "$0")"
 
-packages="mono-complete xvfb xauth"
+packages="mono-complete xvfb xauth fp-utils xdg-utils"
 missing=""
 for package in $packages; do
     dpkg -s "$package" >/dev/null 2>&1 || missing="$missing $package"

@@ -23,6 +23,8 @@ Public Class Report
     End Sub
 
     Private Sub CleanUpTempDir()
+        ' Exists is cached from its first reading, so it is read afresh.
+        TempDir.Refresh()
         If TempDir.Exists Then
             TempDir.Delete(True)
         End If

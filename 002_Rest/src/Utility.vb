@@ -65,18 +65,30 @@ Public Class Utility
     End Function
 
     ''' <summary>
+    ''' Opens a web address or a file with its associated program. Mono's Process.Start no longer
+    ''' hands documents to the desktop, so there xdg-open does.
+    ''' </summary>
+    Public Shared Sub OpenDocument(ByVal Target As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", """" & Target & """")
+        Else
+            System.Diagnostics.Process.Start(Target)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Opens the page with the system's default handler for web addresses.
     ''' </summary>
     Public Shared Sub ShowSupportLink()
-        System.Diagnostics.Process.Start("https://support.vendor.example/Contact/ContactTechnicalService.aspx")
+        OpenDocument("https://support.vendor.example/Contact/ContactTechnicalService.aspx")
     End Sub
 
     Public Shared Sub ShowGeneQuantLink()
-        System.Diagnostics.Process.Start("http://toolsite.example/")
+        OpenDocument("http://toolsite.example/")
     End Sub
 
     Public Shared Sub ShowZenvetixRESTLink()
-        System.Diagnostics.Process.Start("http://www.vendor.example/")
+        OpenDocument("http://www.vendor.example/")
     End Sub
 
 End Class

@@ -356,7 +356,7 @@ Public Class frmMain
         Try
             ' Opens the file in its associated application; a failure is ignored because the
             ' export itself has already succeeded.
-            Process.Start(Filename)
+            Utility.OpenDocument(Filename)
         Catch
             'Could not start
         End Try
@@ -846,7 +846,7 @@ Public Class frmMain
 
     Private Sub tsbtnHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnHelp.Click
 
-        System.Windows.Forms.Help.ShowHelp(Me, System.IO.Path.Combine(Globals.AppDir.FullName, "Rest.chm"), HelpNavigator.Topic, "/whisker_boxplots.htm")
+        System.Windows.Forms.Help.ShowHelp(Me, System.IO.Path.Combine(Globals.AppDir.FullName, "Rest.chm") & "::/whisker_boxplots.htm")
 
     End Sub
 

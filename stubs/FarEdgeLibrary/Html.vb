@@ -100,7 +100,12 @@ Namespace FarEdgeLibrary
     Public Class HtmlDisplay
 
         Public Sub Show(ByVal Path As String)
-            Process.Start(Path)
+            ' Mono's Process.Start no longer hands documents to the desktop, so there xdg-open does.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start("xdg-open", """" & Path & """")
+            Else
+                Process.Start(Path)
+            End If
             Using Waiting As New Form
                 Waiting.Text = "Report"
                 Waiting.Size = New Size(420, 140)
