@@ -22,8 +22,7 @@ Public Class ReportTests
         Environment.SetEnvironmentVariable("BROWSER", "true")
         ' The program's folder, which holds stylesheet.css, is Rest.exe's, not the test runner's.
         GetType(Report).Assembly.GetType("Rest.Globals").GetField("_AppDir", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, New IO.FileInfo(New Uri(GetType(Report).Assembly.CodeBase).LocalPath).Directory)
-        ' Under the test runner there is no entry assembly to take the version from.
-        GetType(Report).Assembly.GetType("Rest.RestApplication").GetField("_assembly", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, GetType(Report).Assembly)
+        TestHost.UseProgramVersion()
         If Environ("TEMP") = "" Then Environment.SetEnvironmentVariable("TEMP", IO.Path.GetTempPath())
         Dim Genes As Genes = TestHost.KnownGenes()
         Genes.Notes = "a<b"

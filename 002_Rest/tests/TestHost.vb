@@ -25,6 +25,11 @@ Public Class TestHost
         Return SaveAnswer
     End Function
 
+    Public Shared Sub UseProgramVersion()
+        ' Under the test runner there is no entry assembly to take the version from.
+        GetType(frmMain).Assembly.GetType("Rest.RestApplication").GetField("_assembly", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, GetType(frmMain).Assembly)
+    End Sub
+
     Public Shared Function TempFile(ByVal Extension As String) As String
         Return IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & "." & Extension)
     End Function
