@@ -1,0 +1,2 @@
+<%@ Control Language="C#" Inherits="Example.Footer" %>
+<hr /><small>Served through System.Web.Hosting.</small>
