@@ -19,14 +19,17 @@ nuget=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: */
 runner="$nuget/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 results=$(mktemp -d)
 export MONO_IOMAP=all
+crashed=0
 for assembly in */tests/bin/Release/net48/*.Tests.dll; do
-    xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$assembly" -parallel none \
-        -xml "$results/$(basename "$assembly").xml"
+    xml="$results/$(basename "$assembly").xml"
+    xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$assembly" -parallel none -xml "$xml"
+    # A runner that ended without writing its results counts as one failure.
+    [ -s "$xml" ] || crashed=$((crashed + 1))
 done
 
-python3 - "$results" <<'PY'
+python3 - "$results" "$crashed" <<'PY'
 import glob, sys, xml.etree.ElementTree as ET
-passed = failed = 0
+passed, failed = 0, int(sys.argv[2])
 for name in glob.glob(sys.argv[1] + "/*.xml"):
     for assembly in ET.parse(name).getroot().iter("assembly"):
         passed += int(assembly.get("passed"))
