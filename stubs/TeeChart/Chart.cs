@@ -29,7 +29,7 @@ namespace TeeChart {
         internal ChartAxes axes;
         internal ChartTitles header, subHeader, footer, subFooter;
         internal ChartPanel panel;
-        internal ChartLegend legend;
+        internal ChartVisibility legend;
         internal ChartWalls walls;
         internal ChartScroll scroll;
         internal ChartZoom zoom;
@@ -60,7 +60,7 @@ namespace TeeChart {
             footer = new ChartTitles(this, 10, 0x000080);
             subFooter = new ChartTitles(this, 10, 0x000080);
             panel = new ChartPanel(this);
-            legend = new ChartLegend(this);
+            legend = new ChartVisibility(this);
             walls = new ChartWalls(this);
             scroll = new ChartScroll(this);
             zoom = new ChartZoom(this);
@@ -343,21 +343,14 @@ namespace TeeChart {
                     SizeF size = g.MeasureString(text, font);
                     g.DrawString(text, font, Brushes.Black, plot.Left - 6 - size.Width, ty - size.Height / 2);
                 }
-                if (bottomAxis.labels.Count > 0) {
-                    foreach (KeyValuePair<double, string> label in bottomAxis.labels) {
-                        float lx = x(label.Key);
-                        SizeF size = g.MeasureString(label.Value, font);
-                        g.DrawLine(Pens.Black, lx, plot.Bottom, lx, plot.Bottom + 4);
-                        g.DrawString(label.Value, font, Brushes.Black, lx - size.Width / 2, plot.Bottom + 6);
-                    }
-                } else {
-                    foreach (double tick in bottomAxis.Ticks(bottomMin, bottomMax)) {
-                        float tx = x(tick);
-                        string text = tick.ToString("G4");
-                        SizeF size = g.MeasureString(text, font);
-                        g.DrawLine(Pens.Black, tx, plot.Bottom, tx, plot.Bottom + 4);
-                        g.DrawString(text, font, Brushes.Black, tx - size.Width / 2, plot.Bottom + 6);
-                    }
+                // The labels given to the bottom axis, else its own ticks.
+                List<KeyValuePair<double, string>> marks = bottomAxis.labels.Count > 0 ? bottomAxis.labels
+                    : bottomAxis.Ticks(bottomMin, bottomMax).ConvertAll(tick => new KeyValuePair<double, string>(tick, tick.ToString("G4")));
+                foreach (KeyValuePair<double, string> mark in marks) {
+                    float mx = x(mark.Key);
+                    SizeF size = g.MeasureString(mark.Value, font);
+                    g.DrawLine(Pens.Black, mx, plot.Bottom, mx, plot.Bottom + 4);
+                    g.DrawString(mark.Value, font, Brushes.Black, mx - size.Width / 2, plot.Bottom + 6);
                 }
                 if (left.title.Caption != "") {
                     SizeF size = g.MeasureString(left.title.Caption, font);
@@ -437,15 +430,18 @@ namespace TeeChart {
         public bool View3D { get { return view3D; } set { Set(ref view3D, value); } }
     }
 
-    internal sealed class ChartWall : ChartPart, IWall {
+    /// <summary>
+    /// A part that is only shown or hidden: a wall, the legend, a series' marks.
+    /// </summary>
+    internal sealed class ChartVisibility : ChartPart, IWall, ILegend, IMarks {
         private bool visible = true;
-        public ChartWall(TChart chart) : base(chart) { }
+        public ChartVisibility(TChart chart) : base(chart) { }
         public bool Visible { get { return visible; } set { Set(ref visible, value); } }
     }
 
     internal sealed class ChartWalls : ChartPart, IWalls {
-        internal readonly ChartWall back;
-        public ChartWalls(TChart chart) : base(chart) { back = new ChartWall(chart); }
+        internal readonly ChartVisibility back;
+        public ChartWalls(TChart chart) : base(chart) { back = new ChartVisibility(chart); }
         public IWall Back { get { return back; } }
     }
 
@@ -453,12 +449,6 @@ namespace TeeChart {
         private uint color = 0xF0F0F0;
         public ChartPanel(TChart chart) : base(chart) { }
         public uint Color { get { return color; } set { Set(ref color, value); } }
-    }
-
-    internal sealed class ChartLegend : ChartPart, ILegend {
-        private bool visible = true;
-        public ChartLegend(TChart chart) : base(chart) { }
-        public bool Visible { get { return visible; } set { Set(ref visible, value); } }
     }
 
     internal sealed class ChartScroll : ChartPart, IScroll {
@@ -477,12 +467,6 @@ namespace TeeChart {
         private uint color;
         public ChartBrush(TChart chart, uint color) : base(chart) { this.color = color; }
         public uint Color { get { return color; } set { Set(ref color, value); } }
-    }
-
-    internal sealed class ChartMarks : ChartPart, IMarks {
-        private bool visible = true;
-        public ChartMarks(TChart chart) : base(chart) { }
-        public bool Visible { get { return visible; } set { Set(ref visible, value); } }
     }
 
     internal sealed class ChartStrings : ChartPart, IStrings {
@@ -694,14 +678,14 @@ namespace TeeChart {
         internal readonly string Title;
         internal readonly uint Color;
         private readonly ChartBoxPlot boxPlot;
-        private readonly ChartMarks marks;
+        private readonly ChartVisibility marks;
 
         public ChartSeries(TChart chart, ESeriesClass seriesClass, string title, uint color) : base(chart) {
             SeriesClass = seriesClass;
             Title = title;
             Color = color;
             boxPlot = new ChartBoxPlot(chart, color);
-            marks = new ChartMarks(chart);
+            marks = new ChartVisibility(chart);
         }
 
         public IBoxPlotSeries asBoxPlot { get { return boxPlot; } }
