@@ -59,8 +59,6 @@ Public Class Document
     End Sub
 
     Private Sub PerformOpen(ByVal Filename As String)
-        RemoveHandler _Genes.GenesChanged, AddressOf FlagForSave
-
         Dim doc As New VersionedXmlDocument
         doc.Load(Filename)
         Dim e As New CompatibilityEngine
@@ -80,6 +78,8 @@ Public Class Document
             Throw New Exception("This file has been created with a more recent version of software. Please upgrade your software.")
         End If
 
+        ' Detached only now, so a refused file leaves the current document tracking its changes.
+        RemoveHandler _Genes.GenesChanged, AddressOf FlagForSave
         _Genes = New Genes(root.Child("Genes"))
 
         ' A missing or unreadable ScaleMode falls back to log scale instead of failing the open.

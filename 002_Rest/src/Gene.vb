@@ -158,7 +158,11 @@ Public Class Gene
         Next
         If Xs.Count < 2 Then Return False
         Dim Intercept, RValue As Double
-        If Not Stats.LineOfBestFit(Pivot.Lists.ToDoubleArray(Xs), Pivot.Lists.ToDoubleArray(Ys), Slope, Intercept, RValue) Then Return False
+        Try
+            If Not Stats.LineOfBestFit(Pivot.Lists.ToDoubleArray(Xs), Pivot.Lists.ToDoubleArray(Ys), Slope, Intercept, RValue) Then Return False
+        Catch ex As Stats.InvalidLineOfBestFixException
+            Return False
+        End Try
         Return Slope <> 0 AndAlso Not Double.IsNaN(Slope) AndAlso Not Double.IsInfinity(Slope)
     End Function
 

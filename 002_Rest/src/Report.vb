@@ -87,7 +87,8 @@ Public Class Report
             tmpnotes = Replace(tmpnotes, "<", "&lt;")
             tmpnotes = Replace(tmpnotes, ">", "&gt;")
             ' Line breaks are converted after escaping so the inserted <br> tags stay markup.
-            tmpnotes = Replace(tmpnotes, vbCrLf, "<br>")
+            ' Mono's multi-line TextBox, and files saved from it, hold plain line feeds.
+            tmpnotes = Replace(Replace(tmpnotes, vbCrLf, "<br>"), vbLf, "<br>")
             Doc.BodyText(tmpnotes)
             Doc.BodyText("<br>")
         End If

@@ -129,7 +129,8 @@ Public Class RestList
     End Function
 
     Function RowExists(ByVal row As Integer) As Boolean
-        Return _items(row).Enabled
+        ' A row past the end of the map was never set.
+        Return row <= UBound(_items) AndAlso _items(row).Enabled
     End Function
 
     Function MinRow() As Integer

@@ -1,6 +1,11 @@
 Public Class ctlGeneRG
     Private _Gene As Gene
     Private _LoadingObject As Boolean = False
+    ''' <summary>
+    ''' The last refusal shown: under Mono the focus comes back after the message box and leaves
+    ''' again, so Validating runs again and would show it without end.
+    ''' </summary>
+    Private _RefusedMessage As String = ""
 
     Public Property Gene() As Gene
         Get
@@ -161,8 +166,10 @@ Public Class ctlGeneRG
         Try
             ValidateWorksheet(wrkControl)
             ValidateWorksheet(wrkSample)
+            _RefusedMessage = ""
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information)
+            If ex.Message <> _RefusedMessage Then MsgBox(ex.Message, MsgBoxStyle.Information)
+            _RefusedMessage = ex.Message
             e.Cancel = True
         End Try
     End Sub

@@ -22,6 +22,11 @@ Partial Public Class ctlGeneSetup
     ''' not call Save and write half-loaded values back into the gene.
     ''' </summary>
     Private _LoadingObject As Boolean = False
+    ''' <summary>
+    ''' The last refusal shown: under Mono the focus comes back after the message box and leaves
+    ''' again, so Validating runs again and would show it without end.
+    ''' </summary>
+    Private _RefusedMessage As String = ""
 
 #End Region
 
@@ -68,7 +73,7 @@ Partial Public Class ctlGeneSetup
             grpValues.Enabled = _Gene IsNot Nothing
             txtEfficiency.Text = ""
             chkReference.Checked = False
-            grpValues.Name = ""
+            grpValues.Text = ""
             lblEfficiencyWarning.Visible = False
             ReloadReactionEfficiency()
 
@@ -216,8 +221,10 @@ Partial Public Class ctlGeneSetup
     Private Sub wrkStandards_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles wrkStandards.Validating
         Try
             ValidateWorksheet(wrkStandards)
+            _RefusedMessage = ""
         Catch ex As System.Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information)
+            If ex.Message <> _RefusedMessage Then MsgBox(ex.Message, MsgBoxStyle.Information)
+            _RefusedMessage = ex.Message
             e.Cancel = True
         End Try
     End Sub

@@ -66,6 +66,10 @@ Public Class frmMain
 
     Private Sub SetUIMode()
 
+        ' Mono's TabControl shows no page when SelectedTab keeps the selected index, as it does
+        ' for a page inserted there, so the selection is cleared first.
+        tabTabs.SelectedIndex = -1
+
         ' The document's mode decides which set of setup tabs is shown.
         If _Document.Genes.Mode = Globals.RESTMode.REST_Standard Then
             SetModeStandard()
@@ -289,6 +293,8 @@ Public Class frmMain
     Private Sub munFilePrintChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles munFilePrintChart.Click
 
         If Not EnsureUpToDate() Then Exit Sub
+        ' Renders the grid and the chart if the Results and Graph tabs have not done it yet.
+        UpdateResults()
 
         'Show print dialog
         With teeChart.Printer
@@ -301,6 +307,8 @@ Public Class frmMain
     Private Sub mnuFilePrintTable_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFilePrintTable.Click
 
         If Not EnsureUpToDate() Then Exit Sub
+        ' Renders the grid and the chart if the Results and Graph tabs have not done it yet.
+        UpdateResults()
 
         'Print
         With wrkResults
@@ -686,6 +694,9 @@ Public Class frmMain
 #Region "Window"
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+
+        ' Mono validates every child before closing, and the graph's Max box vetoes while it is 0.
+        e.Cancel = False
 
         'Prompt to close etc, if the current file has changed
         Try

@@ -21,7 +21,8 @@ Partial Class frmProgress
         Me.Controls.Add(Me.lblMessage)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Name = "frmProgress"
-        Me.ShowInTaskbar = False
+        ' ShowInTaskbar stays True: under Mono, Close is ignored for a form without a taskbar entry
+        ' while the main window runs modal.
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "REST 2009"
         Me.ResumeLayout(False)

@@ -37,9 +37,13 @@ Public Class DocumentTests
         Dim Invalid As String = TestHost.TempFile("rest")
         IO.File.WriteAllText(Invalid, "<Other/>")
         Dim Doc As New Document(New TestHost)
-        Assert.ThrowsAny(Of Exception)(Sub() Doc.FileDocument.Open(Newer))
+        Doc.FileDocument.NewFile()
+        Assert.Throws(Of InvalidRestFileException)(Sub() Doc.FileDocument.Open(Newer))
         Assert.ThrowsAny(Of Exception)(Sub() Doc.FileDocument.Open(Invalid))
         Assert.Equal("", Doc.FileDocument.Filename)
+        ' The current document still tracks its changes.
+        Doc.Genes.Add(New Gene("A", Globals.RESTMode.REST_Standard))
+        Assert.True(CType(Doc.FileDocument, Rest.Desktop.FileDocument).NeedsSave)
     End Sub
 
     <Fact>
@@ -64,6 +68,15 @@ Public Class DocumentTests
         Assert.True(IO.File.Exists(Host.SaveFilename))
         Assert.Equal(0, Doc.Genes.Count)
         Assert.Equal(2, Host.Prompts)
+    End Sub
+
+    <Fact>
+    Public Sub FreshMainWindowClosesOnExit()
+        TestHost.UseProgramVersion()
+        Dim Main As New frmMain
+        Main.Show()
+        Main.Close()
+        Assert.True(Main.IsDisposed)
     End Sub
 
     <Fact>

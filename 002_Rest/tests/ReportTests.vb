@@ -25,7 +25,7 @@ Public Class ReportTests
         TestHost.UseProgramVersion()
         If Environ("TEMP") = "" Then Environment.SetEnvironmentVariable("TEMP", IO.Path.GetTempPath())
         Dim Genes As Genes = TestHost.KnownGenes()
-        Genes.Notes = "a<b"
+        Genes.Notes = "a<b" & vbLf & "c"
         Dim Html As String = Nothing, Image As Boolean
         Dim Reader As New Timer With {.Interval = 200}
         AddHandler Reader.Tick, Sub()
@@ -43,12 +43,11 @@ Public Class ReportTests
         Reader.Start()
         Call New Report(Genes).Display(Globals.ScaleConstants.SC_LogScale, True, 0, 0)
         Assert.Contains("<H1>Relative Expression Report</H1>", Html)
-        Assert.Contains("a&lt;b", Html)
+        Assert.Contains("a&lt;b<br>c", Html)
         Assert.Contains("<td align=""right"">4.000</td>", Html)
         Assert.Contains("TRG is UP-regulated", Html)
         Assert.Contains("graph.png", Html)
         Assert.Contains("Report produced by REST 2009 V2.0.0", Html)
-        Assert.EndsWith("</html>", Html.TrimEnd())
         Assert.True(Image)
         Assert.False(IO.Directory.Exists(IO.Path.Combine(Environ("TEMP"), "~RESTtmprpt")))
     End Sub

@@ -21,6 +21,16 @@ Public Class ResultsTests
         Item.StandardCps.Add(5, 25)
         Assert.False(Item.CalculatedReactionEfficiencyValid())
         Assert.Equal(0.8, Item.ReactionEfficiency())
+
+        ' Equal concentrations give no fit.
+        Dim Equal As New Gene("B", Globals.RESTMode.REST_Standard)
+        Equal.UseCalculatedEfficiency = True
+        For Row As Integer = 1 To 3
+            Equal.StandardConcentrations.Add(Row, 10)
+            Equal.StandardCps.Add(Row, 20 + Row)
+        Next
+        Assert.False(Equal.CalculatedReactionEfficiencyValid())
+        Assert.Equal(0.0, Equal.ReactionEfficiency())
     End Sub
 
     <Fact>
@@ -57,6 +67,12 @@ Public Class ResultsTests
         Dim Message As String = ""
         Assert.False(Genes.HasWarnings(Message))
         Assert.True(Genes.CompleteDataset())
+        ' A standard Cp in a row past the concentrations' list.
+        Genes(1).StandardCps.Add(60, 30)
+        Assert.True(Genes.HasWarnings(Message))
+        Assert.Contains("must have matching Cp", Message)
+        Assert.False(Genes(1).CalculatedReactionEfficiencyValid())
+        Genes(1).StandardCps.Clear()
         Genes(1).SampleCps.Remove(6)
         Assert.True(Genes.HasWarnings(Message))
         Assert.Contains("Cannot generate results", Message)
