@@ -40,7 +40,9 @@ function drawCalendarMonth(textbox, year, month) {
     for (var j = 0; j < links.length; j++) {
         links[j].onclick = function () {
             if (this.className == "calendarMove") {
-                drawCalendarMonth(textbox, year, month + parseInt(this.getAttribute("data-step"), 10));
+                // Through a Date, so that stepping past December or January changes the year.
+                var moved = new Date(year, month + parseInt(this.getAttribute("data-step"), 10), 1);
+                drawCalendarMonth(textbox, moved.getFullYear(), moved.getMonth());
                 return false;
             }
             var chosen = new Date(year, month, parseInt(this.getAttribute("data-day"), 10));

@@ -32,8 +32,8 @@ Public Class Host
         Return Nothing
     End Function
 
-    Public Function Process(ByVal Verb As String, ByVal Path As String, ByVal Query As String, ByVal Headers()() As String, ByVal Body() As Byte) As Reply
-        Dim Request As New WorkerRequest(Verb, Path, Query, Headers, Body)
+    Public Function Process(ByVal Verb As String, ByVal Path As String, ByVal Query As String, ByVal Headers()() As String, ByVal Body() As Byte, ByVal Port As Integer) As Reply
+        Dim Request As New WorkerRequest(Verb, Path, Query, Headers, Body, Port)
         HttpRuntime.ProcessRequest(Request)
         Request.Done.WaitOne()
         Return Request.Result
@@ -48,17 +48,24 @@ Friend Class WorkerRequest
     Private ReadOnly _Verb As String
     Private ReadOnly _Headers()() As String
     Private ReadOnly _Body() As Byte
+    Private ReadOnly _Port As Integer
     Private ReadOnly _Output As New MemoryStream
     Public ReadOnly Result As New Reply
     Public ReadOnly Done As New Threading.ManualResetEvent(False)
 
-    Public Sub New(ByVal Verb As String, ByVal Path As String, ByVal Query As String, ByVal Headers()() As String, ByVal Body() As Byte)
+    Public Sub New(ByVal Verb As String, ByVal Path As String, ByVal Query As String, ByVal Headers()() As String, ByVal Body() As Byte, ByVal Port As Integer)
         MyBase.New(Path.TrimStart("/"c), Query, TextWriter.Null)
         _Path = Path
         _Verb = Verb
         _Headers = Headers
         _Body = Body
+        _Port = Port
     End Sub
+
+    ' The port the host listens on, which Request.Url and the links built from it carry.
+    Public Overrides Function GetLocalPort() As Integer
+        Return _Port
+    End Function
 
     ' The whole path names the file: SimpleWorkerRequest would take all past its first folder as
     ' path info, so that no file below a folder could be found.
@@ -194,7 +201,7 @@ Public Class WebServer
         Next
         Dim Body As New MemoryStream
         Context.Request.InputStream.CopyTo(Body)
-        Dim Reply As Reply = _Application.Process(Context.Request.HttpMethod, Context.Request.Url.AbsolutePath, Context.Request.Url.Query.TrimStart("?"c), Headers.ToArray(), Body.ToArray())
+        Dim Reply As Reply = _Application.Process(Context.Request.HttpMethod, Context.Request.Url.AbsolutePath, Context.Request.Url.Query.TrimStart("?"c), Headers.ToArray(), Body.ToArray(), Context.Request.Url.Port)
         Context.Response.StatusCode = Reply.Status
         For Each Header As String() In Reply.Headers
             If Not String.Equals(Header(0), "Content-Length", StringComparison.OrdinalIgnoreCase) Then

@@ -19,13 +19,66 @@ Public Class SqlTests
     Public Sub LiteralsAndParameters()
         Assert.Equal("'O''Neil'", Convert.CMsSqlString("O'Neil"))
         Assert.Equal("NULL", Convert.CMsSqlString(""))
-        Assert.Equal("'2009-03-04 05:06:07'", Convert.CMsSqlDate(New Date(2009, 3, 4, 5, 6, 7)))
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("th-TH")
+        Try
+            Assert.Equal("'2009-03-04 05:06:07'", Convert.CMsSqlDate(New Date(2009, 3, 4, 5, 6, 7)))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
         Assert.Equal("NULL", Convert.CMsSqlDate(Nothing))
         Assert.Equal(DBNull.Value, Convert.ParameterAutoId("@Id", 0).Value)
         Assert.Equal(7L, Convert.ParameterAutoId("@Id", 7).Value)
         Assert.Equal(DBNull.Value, Convert.ParameterString("@Name", Nothing).Value)
         Assert.Equal("x", Convert.ParameterString("@Name", "x").Value)
         Assert.Equal(DBNull.Value, Convert.ParameterDate("@Born", Nothing).Value)
+    End Sub
+
+    <Fact>
+    Public Sub TypedReadsFromADataReader()
+        Dim Server As New TdsListener
+        Dim Born As New Date(2009, 3, 4, 5, 6, 7)
+        Server.AddColumn("id", 7)
+        Server.AddColumn("total", 9000000000L)
+        Server.AddColumn("height", 1.5)
+        Server.AddColumn("active", True)
+        Server.AddColumn("name", "Ann")
+        Server.AddColumn("born", Born)
+        Server.AddColumn("price", 12.34D)
+        Using Connection As New SqlClient.SqlConnection(Server.ConnectionString)
+            Connection.Open()
+            Dim Reader As SqlClient.SqlDataReader = New SqlClient.SqlCommand("select", Connection).ExecuteReader()
+            Assert.True(Reader.Read())
+            Assert.Equal(7, Convert.ReadIntegerAutoId(Reader, "id"))
+            Assert.Equal(7, Convert.ReadIntegerNotNull(Reader, "id"))
+            Assert.Equal(7, Convert.ReadIntegerNull(Reader, "id").Value)
+            Assert.Equal(9000000000L, Convert.ReadBigIntegerNotNull(Reader, "total"))
+            Assert.Equal(9000000000L, Convert.ReadBigIntegerNull(Reader, "total").Value)
+            Assert.Equal(1.5, Convert.ReadDoubleNotNull(Reader, "height"))
+            Assert.Equal(1.5, Convert.ReadDoubleNull(Reader, "height").Value)
+            Assert.True(Convert.ReadBooleanNotNull(Reader, "active"))
+            Assert.True(Convert.ReadBooleanNull(Reader, "active").Value)
+            Assert.Equal("Ann", Convert.ReadStringNotNull(Reader, "name"))
+            Assert.Equal("Ann", Convert.ReadStringNull(Reader, "name"))
+            Assert.Equal(Born, Convert.ReadDateNotNull(Reader, "born"))
+            Assert.Equal(Born, Convert.ReadDateNull(Reader, "born"))
+            Assert.Equal(12.34D, Convert.ReadMoneyNotNull(Reader, "price"))
+            Assert.Equal(12.34D, Convert.ReadMoneyNull(Reader, "price").Value)
+
+            Assert.True(Reader.Read())
+            Assert.Equal(0, Convert.ReadIntegerAutoId(Reader, "id"))
+            Assert.Throws(Of InvalidCastException)(Function() Convert.ReadIntegerNotNull(Reader, "id"))
+            Assert.True(Convert.ReadIntegerNull(Reader, "id").IsNull)
+            Assert.True(Convert.ReadBigIntegerNull(Reader, "total").IsNull)
+            Assert.True(Convert.ReadDoubleNull(Reader, "height").IsNull)
+            Assert.True(Convert.ReadBooleanNull(Reader, "active").IsNull)
+            Assert.Equal("", Convert.ReadStringNull(Reader, "name"))
+            Assert.Equal("", Convert.ReadStringNotNull(Reader, "name"))
+            Assert.Equal(Nothing, Convert.ReadDateNull(Reader, "born"))
+            Assert.Equal(Nothing, Convert.ReadDateNotNull(Reader, "born"))
+            Assert.True(Convert.ReadMoneyNull(Reader, "price").IsNull)
+            Assert.False(Reader.Read())
+        End Using
     End Sub
 
     Private Shared Function Rendered(ByVal Condition As FieldCondition) As String

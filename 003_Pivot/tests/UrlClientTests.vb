@@ -32,8 +32,8 @@ Public Class UrlClientTests
         Dim Box As New UI.WebControls.TextBox With {.ID = "Box"}
         Client.RegisterEnterKeypressHandler(Box, Button)
         Assert.Equal("javascript:if (event.keyCode == 13){document.getElementById('Go').click();return false;};", Box.Attributes("onkeypress"))
-        Client.AddValueEnumeration(Button, Box, New Double() {0, 10}, New CompareTypes() {CompareTypes.LessThan, CompareTypes.GreaterThan}, New Pivot.Sql.Conditions.JoinTypes() {Pivot.Sql.Conditions.JoinTypes.WithOr, Pivot.Sql.Conditions.JoinTypes.WithOr}, "Sure?", EventTypes.Change)
-        Assert.Equal("javascript:if(Box.value < 0 || Box.value > 10){if( confirm('Sure?')){return 1;}else{Box.value = '';return 0;}} else {return 1;}", Button.Attributes("onchange"))
+        Client.AddValueEnumeration(Button, Box, New Double() {0, 10, 0}, New CompareTypes() {CompareTypes.LessThan, CompareTypes.GreaterThan, CompareTypes.Equal}, New Pivot.Sql.Conditions.JoinTypes() {Pivot.Sql.Conditions.JoinTypes.WithOr, Pivot.Sql.Conditions.JoinTypes.WithAnd, Pivot.Sql.Conditions.JoinTypes.WithOr}, "Sure?", EventTypes.Change)
+        Assert.Equal("javascript:if(Box.value < 0 || Box.value > 10 && Box.value == 0){if( confirm('Sure?')){return 1;}else{Box.value = '';return 0;}} else {return 1;}", Button.Attributes("onchange"))
         Assert.Equal("document.getElementById('Box')", Client.GetReference("Box"))
     End Sub
 

@@ -73,6 +73,24 @@ Public Class WebUiTests
         Assert.Matches("name=""Visits"" id=""Visits"" value=""2""", Browser.Page)
     End Sub
 
+    Private Class Frame
+        Implements Pivot.WebUi.IWebControlContainer
+        Public ReadOnly Property ChildContainer() As UI.WebControls.WebControl Implements Pivot.WebUi.IWebControlContainer.ChildContainer
+            Get
+                Return New UI.WebControls.Panel With {.ID = "Inner"}
+            End Get
+        End Property
+    End Class
+
+    <Fact>
+    Public Sub ClickHandlerSetsAContainersVisibility()
+        Dim Page As New Example.DefaultPage
+        Dim Button As New UI.WebControls.Button With {.ID = "Hide"}
+        Page.FormBase.Client.RegisterClickHandlerSetVisible(Button, New Frame, False)
+        Assert.Equal("javascript: return SetVisibleHide();", Button.Attributes("onclick"))
+        Assert.True(Page.ClientScript.IsClientScriptBlockRegistered(GetType(Example.DefaultPage), "SetVisibleHide()"))
+    End Sub
+
     <Fact>
     Public Sub WebAssetsAreServed()
         Dim Browser As New ExampleSite

@@ -11,22 +11,29 @@ Public Class XmlTests
 
     <Fact>
     Public Sub WriterOutputReadsBackThroughNode()
-        Dim Xml As String = Written(Sub(W)
-                                        W.WriteStartElement("Gene")
-                                        W.WriteElement("Name", "a<b")
-                                        W.WriteElement("Efficiency", 0.95)
-                                        W.WriteElement("Reference", True)
-                                        W.WriteElement("Cps", New Double() {20.5, 21, -3})
-                                        W.WriteElement("When", New Date(2009, 3, 4, 5, 6, 7))
-                                        W.WriteEndElement()
-                                    End Sub)
-        Dim Gene As Pivot.Xml.Node = New Pivot.Xml.Node(Xml).Child("Gene")
-        Assert.Equal("a<b", Gene.ChildValue("Name").AsString())
-        Assert.Equal(0.95, Gene.ChildValue("Efficiency").AsDouble())
-        Assert.True(Gene.ChildValue("Reference").AsBoolean())
-        Assert.Equal(New Double() {20.5, 21, -3}, Gene.ChildValue("Cps").AsDoubles())
-        Assert.Equal(New Date(2009, 3, 4, 5, 6, 7), Gene.ChildValue("When").AsDate())
-        Assert.Equal("2009-03-04T05:06:07", Gene.ChildValue("When").AsXmlText())
+        ' The date is written the same whatever the user's culture and calendar.
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("th-TH")
+        Try
+            Dim Xml As String = Written(Sub(W)
+                                            W.WriteStartElement("Gene")
+                                            W.WriteElement("Name", "a<b")
+                                            W.WriteElement("Efficiency", 0.95)
+                                            W.WriteElement("Reference", True)
+                                            W.WriteElement("Cps", New Double() {20.5, 21, -3})
+                                            W.WriteElement("When", New Date(2009, 3, 4, 5, 6, 7))
+                                            W.WriteEndElement()
+                                        End Sub)
+            Dim Gene As Pivot.Xml.Node = New Pivot.Xml.Node(Xml).Child("Gene")
+            Assert.Equal("a<b", Gene.ChildValue("Name").AsString())
+            Assert.Equal(0.95, Gene.ChildValue("Efficiency").AsDouble())
+            Assert.True(Gene.ChildValue("Reference").AsBoolean())
+            Assert.Equal(New Double() {20.5, 21, -3}, Gene.ChildValue("Cps").AsDoubles())
+            Assert.Equal(New Date(2009, 3, 4, 5, 6, 7), Gene.ChildValue("When").AsDate())
+            Assert.Equal("2009-03-04T05:06:07", Gene.ChildValue("When").AsXmlText())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
     End Sub
 
     <Fact>

@@ -16,7 +16,7 @@ Namespace Sql
 			End If
 			' The colons are escaped so they come out as literal colons instead of the culture's
 			' time separator.
-			Return "'" & Format(Value, "yyyy-MM-dd HH\:mm\:ss") & "'"
+			Return "'" & Value.ToString("yyyy-MM-dd HH\:mm\:ss", System.Globalization.CultureInfo.InvariantCulture) & "'"
 		End Function
 		Public Shared Function CMsSqlString(ByVal Value As String) As String
 			' In VB, comparing to "" is also true for Nothing, so both Nothing and the empty
@@ -162,7 +162,7 @@ Namespace Sql
 			If R.Item(Name) Is DBNull.Value Then
 				Return Nothing
 			End If
-			Return CType(R.Item(Name), SqlTypes.SqlMoney)
+			Return New SqlTypes.SqlMoney(CType(R.Item(Name), Decimal))
 		End Function
 
 		''' <summary>

@@ -70,7 +70,7 @@ Public Class Client
 				Case CompareTypes.NotEqual : FunctionLine = FunctionLine & "!= "
 			End Select
 			FunctionLine = FunctionLine & CStr(Val)
-			If Val <> TestValues(TestValues.Length - 1) Then
+			If i <> TestValues.Length - 1 Then
 				If JoinType(i) = Pivot.Sql.Conditions.JoinTypes.WithAnd Then
 					FunctionLine = FunctionLine & " && "
 				ElseIf JoinType(i) = Pivot.Sql.Conditions.JoinTypes.WithOr Then

@@ -553,7 +553,7 @@ Public Class FormBase
         End Sub
 
         Public Sub RegisterClickHandlerSetVisible(ByVal Button As Web.UI.IAttributeAccessor, ByVal Target As IWebControlContainer, ByVal Visible As Boolean)
-            RegisterClickHandlerSetVisible(Button, Target.ChildContainer, Visible)
+            RegisterClickHandlerSetVisible(Button, New Web.UI.WebControls.WebControl() {Target.ChildContainer}, New Boolean() {Visible})
         End Sub
 
         Friend Shared Function GetVisibleJs(ByVal Control As Web.UI.Control, ByVal Visible As Boolean) As String

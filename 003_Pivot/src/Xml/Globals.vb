@@ -5,7 +5,7 @@ Friend Module Globals
 #Region " Dates "
 
     Function ToXmlDate(ByVal Rhs As Date) As String
-        Return Format(Rhs, FormatString)
+        Return Rhs.ToString(FormatString, System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Function FromXmlDate(ByVal Rhs As String) As Date
