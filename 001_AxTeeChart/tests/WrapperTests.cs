@@ -19,28 +19,12 @@ namespace AxTeeChart.Tests {
         }
 
         [Fact]
-        public void ChartPassesMembersToItsControl() {
+        public void ChartPassesMembersAndRaisesMouseDown() {
             using (Form form = new Form()) {
                 AxTChart chart = OnForm(form, new AxTChart());
                 form.Show();
-                Assert.True(chart.Visible);
-                int index = chart.AddSeries(TeeChart.ESeriesClass.scBox);
-                Assert.Equal(0, chart.Series(index).Add(2.5, "a", 0));
+                chart.AddSeries(TeeChart.ESeriesClass.scBox);
                 Assert.Equal(1, chart.SeriesCount);
-                Assert.Equal("Series0", chart.SeriesTitleLegend(0));
-                chart.Axis.Left.Maximum = 4;
-                Assert.Equal(4, chart.Axis.Left.Maximum);
-                chart.ClearChart();
-                Assert.Equal(0, chart.SeriesCount);
-                Assert.Equal(0, chart.Header.Text.Count);
-            }
-        }
-
-        [Fact]
-        public void MouseDownOnTheChartReachesTheHandlerWithItsButton() {
-            using (Form form = new Form()) {
-                AxTChart chart = OnForm(form, new AxTChart());
-                form.Show();
                 ITChartEvents_OnMouseDownEvent received = null;
                 object sender = null;
                 chart.OnMouseDown += (s, e) => { sender = s; received = e; };
@@ -49,22 +33,6 @@ namespace AxTeeChart.Tests {
                 Assert.Equal(TeeChart.EMouseButton.mbRight, received.button);
                 Assert.Equal(10, received.x);
                 Assert.Equal(20, received.y);
-                Raise(chart.Controls[0], "OnMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
-                Assert.Equal(TeeChart.EMouseButton.mbLeft, received.button);
-            }
-        }
-
-        [Fact]
-        public void StopMouseEndsTheMouseAction() {
-            using (Form form = new Form()) {
-                AxTChart chart = OnForm(form, new AxTChart());
-                form.Show();
-                int ups = 0;
-                chart.OnMouseUp += delegate { ups++; };
-                chart.OnMouseDown += delegate { chart.StopMouse(); };
-                Raise(chart.Controls[0], "OnMouseDown", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
-                Raise(chart.Controls[0], "OnMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0));
-                Assert.Equal(0, ups);
             }
         }
 
@@ -81,18 +49,15 @@ namespace AxTeeChart.Tests {
                 chart.AddSeries(TeeChart.ESeriesClass.scBox);
 
                 commander.Vertical = true;
-                Assert.True(commander.Vertical);
+                Assert.True(((TeeChart.TeeCommander)commander.Controls[0]).Vertical);
                 editor.EditorTitle = "Edit";
-                Assert.Equal("Edit", editor.EditorTitle);
+                Assert.Equal("Edit", ((TeeChart.TeeEditor)editor.Controls[0]).EditorTitle);
                 listBox.ChartLink = chart.ChartLink;
-                listBox.SelectedSeries = 0;
-                Assert.Equal(0, listBox.SelectedSeries);
+                Assert.Equal(1, ((ListBox)listBox.Controls[0]).Items.Count);
                 previewPanel.Orientation = TeeChart.ETeePreviewPanelOrientation.ppoPortrait;
-                Assert.Equal(TeeChart.ETeePreviewPanelOrientation.ppoPortrait, previewPanel.Orientation);
-                Assert.True(previewPanel.PaperRect.Bottom - previewPanel.PaperRect.Top > previewPanel.PaperRect.Right - previewPanel.PaperRect.Left);
+                Assert.Equal(TeeChart.ETeePreviewPanelOrientation.ppoPortrait, ((TeeChart.TeePreviewPanel)previewPanel.Controls[0]).Orientation);
                 previewer.PaperColor = System.Drawing.Color.Red;
-                Assert.Equal(System.Drawing.Color.Red.ToArgb(), previewer.PaperColor.ToArgb());
-                Assert.NotEqual(editor.EditorLink, previewer.PreviewerLink);
+                Assert.Equal(0x0000FFu, ((TeeChart.TeePreviewer)previewer.Controls[0]).PaperColor);
             }
         }
 

@@ -37,7 +37,10 @@ Public Class Gene
         Dim Targets() As RestList = Lists()
         For Index As Integer = 0 To Names.Length - 1
             Dim ListNode As Pivot.Xml.Node = Xml.Child(Names(Index))
-            If ListNode IsNot Nothing Then Call New RestList(ListNode).CopyTo(Targets(Index))
+            If ListNode IsNot Nothing Then
+                Dim Source As New RestList(ListNode)
+                Source.CopyTo(Targets(Index))
+            End If
         Next
     End Sub
 

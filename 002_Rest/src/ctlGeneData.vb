@@ -23,7 +23,6 @@ Public Class ctlGeneData
         wrkControl.Height = (grpValues.Height - wrkControl.Top - 10)
         wrkSample.Height = wrkControl.Height
     End Sub
-#End Region
     ''' <summary>
     ''' Enter moves down a gene's column.
     ''' </summary>
@@ -32,6 +31,7 @@ Public Class ctlGeneData
             Grid.EnterKeyMoveTo = FlexCell.Grid.MoveToEnum.Down
         Next
     End Sub
+#End Region
 #Region "Loading the Genes Object"
     Public Property Genes() As Genes
         Get

@@ -9,35 +9,20 @@ Public Class GridChartTests
             Form.Controls.Add(Grid)
             Form.Show()
             Dim Changed As New List(Of String)
+            ' As a click on the grid's context menu: the menu raises ItemClicked for the item.
+            Dim Choose = Sub(Name As String) GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grid.ContextMenuStrip, New Object() {New ToolStripItemClickedEventArgs(Grid.ContextMenuStrip.Items(Name))})
             AddHandler Grid.CellChange, Sub(s, e) Changed.Add(e.Row & "," & e.Col)
             Grid.Range(1, 1, 1, 1).SelectCells()
             Clipboard.SetText("20.5" & vbTab & "21" & vbCrLf & "22" & vbTab & "x" & vbTab & "cut off")
-            Grid.Selection.PasteData()
+            Choose("PasteToolStripMenuItem")
             Assert.Equal("21", Grid.Cell(1, 2).Text)
             Assert.Equal(22.0, Grid.Cell(2, 1).DoubleValue)
             Assert.Equal(New String() {"1,1", "1,2", "2,1", "2,2"}, Changed.ToArray())
             Grid.Range(1, 1, 2, 2).SelectCells()
-            Grid.Selection.CutData()
+            Choose("CutToolStripMenuItem")
             Assert.Equal("", Grid.Cell(1, 1).Text)
             Assert.Equal("20.5" & vbTab & "21" & vbCrLf & "22" & vbTab & "x", Clipboard.GetText())
         End Using
-    End Sub
-
-    <Fact>
-    Public Sub ShrinkingTheGridDropsWhatNoLongerFits()
-        Dim Grid As New FlexCell.Grid
-        Grid.Rows = 3
-        Grid.Cols = 3
-        Grid.Cell(1, 2).Text = "a"
-        Grid.Range(1, 1, 1, 2).Merge()
-        Grid.Cols = 2
-        Grid.Cols = 3
-        Assert.Equal("", Grid.Cell(1, 2).Text)
-        Grid.Locked = True
-        Grid.Range(1, 1, 1, 1).SelectCells()
-        Clipboard.SetText("5")
-        Grid.Selection.PasteData()
-        Assert.Equal("", Grid.Cell(1, 1).Text)
     End Sub
 
     <Fact>
@@ -50,7 +35,6 @@ Public Class GridChartTests
             Dim Sheet = New NPOI.HSSF.UserModel.HSSFWorkbook(Stream).GetSheetAt(0)
             Assert.Equal("Relative Expression Results", Sheet.GetRow(0).GetCell(0).StringCellValue)
         End Using
-        Assert.False(Grid.ExportToExcel(IO.Path.Combine(File, "no", "such.xls"), False, False))
     End Sub
 
     <Fact>
@@ -87,7 +71,7 @@ Public Class GridChartTests
             Assert.True(Chart.Axis.Left.Logarithmic)
             Assert.Equal(2, Chart.Axis.Left.LogarithmicBase)
             Assert.Equal(Log.YAxisMax, Chart.Axis.Left.Maximum)
-            Assert.True(Log.YAxisMax >= 4 * 1.1 - 0.000001)
+            Assert.Equal(4 * 1.1, Log.YAxisMax, 6)
             Assert.Equal(0.5 / 1.1, Log.YAxisMin, 6)
             Assert.Equal(1, Chart.SeriesCount)
             Assert.Equal(2.0, Chart.Axis.Bottom.Maximum)

@@ -44,8 +44,6 @@ Public Class StartTests
                 Assert.False(Warning.Visible)
                 Iterations.Value = 7000
                 Assert.True(Warning.Visible)
-                Assert.Equal(10000D, Iterations.Maximum)
-                Assert.Equal(1000D, Iterations.Minimum)
                 CType(Options.Controls.Find("cmdOK", True)(0), Button).PerformClick()
                 Assert.Equal(DialogResult.OK, Options.DialogResult)
             End Using

@@ -178,10 +178,6 @@ Public Class WebServer
         Listening.Start()
     End Sub
 
-    Public Sub [Stop]()
-        _Listener.Close()
-    End Sub
-
     Private Sub Listen()
         While _Listener.IsListening
             Dim Context As HttpListenerContext

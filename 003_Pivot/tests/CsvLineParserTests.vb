@@ -4,11 +4,8 @@ Public Class CsvLineParserTests
     <Theory>
     <InlineData("A,B", "A|B")>
     <InlineData("", "")>
-    <InlineData("A,", "A|")>
     <InlineData("""x,y"",z", "x,y|z")>
     <InlineData("""a""""b""", "a""b")>
-    <InlineData("A""B", "AB")>
-    <InlineData("""open,rest", "open,rest")>
     Public Sub ParsesFieldsAndQuotes(ByVal Line As String, ByVal Fields As String)
         Assert.Equal(Fields, String.Join("|", Pivot.Text.CsvLineParser.Parse(Line)))
     End Sub

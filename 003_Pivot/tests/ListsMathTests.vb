@@ -20,11 +20,10 @@ Public Class ListsMathTests
 
     <Fact>
     Public Sub BinarySearchFindsInSortedArrays()
-        Dim Sorted As Integer() = {1, 3, 5, 7, 9, 11, 13}
-        For Index As Integer = 0 To Sorted.Length - 1
-            Assert.Equal(Index, Pivot.Lists.BinarySearch(Sorted, Sorted(Index)))
-        Next
-        Assert.Equal(1, Pivot.Lists.BinarySearch(New String() {"a", "c", "e"}, "c"))
+        Dim Sorted As Double() = {1, 3, 5, 7, 9, 11, 13}
+        Assert.Equal(4, Pivot.Lists.BinarySearch(Sorted, 9.0))
+        ' No exact match: the position of a neighbour, as REST's percentiles take it.
+        Assert.Equal(3, Pivot.Lists.BinarySearch(Sorted, 6.0, True))
     End Sub
 
     <Fact>

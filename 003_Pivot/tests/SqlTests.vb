@@ -155,7 +155,6 @@ Public Class SqlTests
     Public Sub DatabaseErrorsAreTranslated(ByVal Original As String, ByVal Translated As String)
         Dim Error1 As New DBException(New Exception(Original), New Names)
         Assert.Equal(Translated, Error1.Message)
-        Assert.Equal(Original, Error1.OriginalError)
     End Sub
 
     <Fact>

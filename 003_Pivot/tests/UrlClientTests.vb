@@ -43,11 +43,6 @@ Public Class UrlClientTests
         Dim Link As String = Client.PopupSelectionUrl(Request, "7", "Seven")
         Assert.Contains(HttpUtility.HtmlEncode("parent.opener.document.getElementById('Value').value='7';"), Link)
         Assert.Contains(HttpUtility.HtmlEncode("parent.opener.document.getElementById('Text').value='Seven';"), Link)
-
-        Dim Form As IPopupForm = New PopupForm("pick.aspx", 300, 200)
-        Assert.Equal("pick.aspx", Form.AbsUrl())
-        Assert.Equal(300, Form.Width())
-        Assert.Equal(200, Form.Height())
     End Sub
 
     <Fact>

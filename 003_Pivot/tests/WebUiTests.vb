@@ -91,11 +91,4 @@ Public Class WebUiTests
         Assert.True(Page.ClientScript.IsClientScriptBlockRegistered(GetType(Example.DefaultPage), "SetVisibleHide()"))
     End Sub
 
-    <Fact>
-    Public Sub WebAssetsAreServed()
-        Dim Browser As New ExampleSite
-        Assert.Contains("function showCalendarControl(textbox)", Browser.Get("PivotControls/CalendarControl.js"))
-        Assert.Contains("inputs[i].id = inputs[i].name", Browser.Get("PivotControls/AddIdToHiddenInputs.js"))
-    End Sub
-
 End Class

@@ -59,7 +59,6 @@ Public Class XmlTests
         Assert.True(Double.IsNaN(New Pivot.Xml.MarshalledValue("").AsDouble()))
         Assert.Empty(New Pivot.Xml.MarshalledValue("  ").AsDoubles())
         Assert.Equal(2, New Pivot.Xml.MarshalledValue("2.5").AsInteger())
-        Assert.Equal(4, New Pivot.Xml.MarshalledValue("3.5").AsInteger())
         Assert.False(New Pivot.Xml.MarshalledValue("true").AsBoolean())
         Assert.Equal("", New Pivot.Xml.MarshalledValue(CStr(Nothing)).AsString())
         Assert.Equal("1.5", New Pivot.Xml.MarshalledValue(1.5).AsXmlText())

@@ -15,7 +15,6 @@ namespace AxTeeChart {
 
         private readonly Guid clsid;
         private object ocx;
-        private AboutBoxDelegate aboutBoxDelegate;
         private System.Windows.Forms.AxHost.State ocxState;
 
         protected AxHost(string clsid) {
@@ -53,10 +52,6 @@ namespace AxTeeChart {
             set { base.Enabled = value; }
         }
 
-        protected override Size DefaultSize {
-            get { return new Size(75, 23); }
-        }
-
         protected virtual void AttachInterfaces() { }
 
         protected virtual void CreateSink() { }
@@ -71,15 +66,7 @@ namespace AxTeeChart {
             return ocx != null;
         }
 
-        protected void SetAboutBoxDelegate(AboutBoxDelegate d) {
-            aboutBoxDelegate = d;
-        }
-
-        public void ShowAboutBox() {
-            if (aboutBoxDelegate != null) {
-                aboutBoxDelegate();
-            }
-        }
+        protected void SetAboutBoxDelegate(AboutBoxDelegate d) { }
 
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
         public System.Windows.Forms.AxHost.State OcxState {
