@@ -335,6 +335,12 @@ namespace AxTeeChart {
             // The wrapper is used as sender so handlers see the control they subscribed to.
             parent.RaiseOnOnAfterDraw(parent, e);
         }
+        public virtual void OnChangeMargins(ref bool disableProportional, int left, int top, int right, int bottom) {
+            ITeePreviewPanelEvents_OnChangeMarginsEvent e = new ITeePreviewPanelEvents_OnChangeMarginsEvent(disableProportional, left, top, right, bottom);
+            parent.RaiseOnOnChangeMargins(parent, e);
+            // A handler's change to the flag goes back to the control.
+            disableProportional = e.disableProportional;
+        }
       }
       /// <summary>
       /// Delegate type for OnChangeMargins. Its argument is the mutable margins object defined

@@ -56,6 +56,12 @@ namespace AxTeeChart.Tests {
                 Assert.Equal(1, ((ListBox)listBox.Controls[0]).Items.Count);
                 previewPanel.Orientation = TeeChart.ETeePreviewPanelOrientation.ppoPortrait;
                 Assert.Equal(TeeChart.ETeePreviewPanelOrientation.ppoPortrait, ((TeeChart.TeePreviewPanel)previewPanel.Controls[0]).Orientation);
+                ITeePreviewPanelEvents_OnChangeMarginsEvent margins = null;
+                previewPanel.OnChangeMargins += (s, e) => { margins = e; e.disableProportional = true; };
+                bool disableProportional = false;
+                new AxTeePreviewPanelEventMulticaster(previewPanel).OnChangeMargins(ref disableProportional, 1, 2, 3, 4);
+                Assert.Equal(4, margins.bottom);
+                Assert.True(disableProportional);
                 previewer.PaperColor = System.Drawing.Color.Red;
                 Assert.Equal(0x0000FFu, ((TeeChart.TeePreviewer)previewer.Controls[0]).PaperColor);
             }

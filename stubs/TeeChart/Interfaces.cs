@@ -275,7 +275,10 @@ namespace TeeChart {
         void OnDblClickSeries(int seriesIndex);
     }
 
-    public interface ITeePreviewPanelEvents { void OnAfterDraw(); }
+    public interface ITeePreviewPanelEvents {
+        void OnAfterDraw();
+        void OnChangeMargins(ref bool disableProportional, int left, int top, int right, int bottom);
+    }
 
     /// <summary>
     /// The chart's outgoing interface: one method a TeeChart event, joined to a sink through the
