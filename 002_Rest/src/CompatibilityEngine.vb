@@ -128,7 +128,8 @@ Public Class VersionedXmlDocument
     ' A top-level Genes element is taken as version 1.0 without reading FileVersion.
     If Not xmlnode.Child("Genes") Is Nothing Then Return 1.0
     Dim restnode As Pivot.Xml.Node = xmlnode.Child("Rest")
-    If restnode.ChildValue("FileVersion").AsDouble() <> Double.NaN Then
+    ' No Rest element, or an empty or missing FileVersion, makes the file invalid.
+    If restnode IsNot Nothing AndAlso restnode.ChildValue("FileVersion") IsNot Nothing AndAlso Not Double.IsNaN(restnode.ChildValue("FileVersion").AsDouble()) Then
       Return restnode.ChildValue("FileVersion").AsDouble()
     End If
     Throw New InvalidRestFileException

@@ -24,6 +24,7 @@ Public Class Document
 
         _Genes = New Genes(Globals.GetDefaultMode)
         _ScaleMode = Globals.ScaleConstants.SC_LogScale
+        AddHandler _Genes.GenesChanged, AddressOf FlagForSave
         ' Cleared last so that building the initial empty gene set does not leave the document
         ' marked as needing a save.
         _FileDocument.NeedsSave = False
@@ -116,7 +117,9 @@ Public Class Document
     End Sub
 
     Private Sub _FileDocument_FileChanged(ByVal source As Object, ByVal args As EventArgs) Handles _FileDocument.FileChanged
-        ' From here on, any gene change marks the document as needing a save.
+        ' From here on, any gene change marks the document as needing a save. A save keeps the same
+        ' genes, so their handler is detached first to stay single.
+        RemoveHandler _Genes.GenesChanged, AddressOf FlagForSave
         AddHandler _Genes.GenesChanged, AddressOf FlagForSave
         RaiseEvent FileChanged(source, args)
     End Sub

@@ -46,7 +46,10 @@ Public Class Genes
             Return CType(Me.List.Item(Index), Gene)
         End Get
         Set(ByVal Value As Gene)
+            ' The replaced gene is unhooked and the new one hooked, as in Remove and Add.
+            RemoveHandler Item(Index).GeneChanged, AddressOf FlagForUpdate
             Me.List(Index) = Value
+            AddHandler Value.GeneChanged, AddressOf FlagForUpdate
             OnGenesChanged()
         End Set
     End Property

@@ -108,7 +108,7 @@ Public Class RestList
 
     Sub Remove(ByVal row As Integer)
         _rows.Remove(row)
-        If LBound(_items) < row And row < UBound(_items) Then
+        If LBound(_items) <= row And row <= UBound(_items) Then
             _items(row).Enabled = False
         End If
     End Sub

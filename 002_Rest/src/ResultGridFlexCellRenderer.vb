@@ -100,7 +100,7 @@ Public Class ResultGridFlexCellRenderer
             CurrentRow += 1
         Next Row
 
-        CurrentCol = 1
+        CurrentCol = InitialColumn
         For Each Column As ResultGrid.Column In Results.Columns
             Width = Grid.Column(CurrentCol).Width
             ' AutoFit may only widen a column: a column that would shrink below its preset width

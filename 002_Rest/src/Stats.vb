@@ -378,7 +378,7 @@ Public Class Stats
     ''' </summary>
     Public Shared Function StdError(ByRef Values() As Double) As Double
         Dim intN As Integer = UBound(Values) + 1
-        If intN >= 0 Then
+        If intN > 0 Then
             Return StdDev(Values) / Math.Sqrt(intN)
         Else
             Return 0

@@ -62,7 +62,7 @@ Public Class ctlGeneData
         'Clearing the Cycle Curve Data
         wrkSample.Range(0, 0, wrkSample.Rows - 1, wrkSample.Cols - 1).ClearText()
         wrkSample.Cols = 1
-        wrkControl.Range(0, 0, wrkControl.Rows - 1, wrkSample.Cols - 1).ClearText()
+        wrkControl.Range(0, 0, wrkControl.Rows - 1, wrkControl.Cols - 1).ClearText()
         wrkControl.Cols = 1
     End Sub
     Private Sub LoadAllGeneData()

@@ -56,6 +56,12 @@ Public Class frmMain
 
         Catch ex As Desktop.CancelException
             Exit Sub
+        Catch ex As Exception
+            ' As from the Open menu the message is shown; an untitled document takes the file's
+            ' place.
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            _Document.FileDocument.NewFile()
+            SetUIMode()
         End Try
 
     End Sub
@@ -825,6 +831,8 @@ Public Class frmMain
 
     Private Sub tsnumGraphMin_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsnumGraphMin.ValueChanged
 
+        ' A minimum at or above the maximum is left to Validating, which refuses it.
+        If CDbl(tsnumGraphMin.Value) >= YAxisMax Then Exit Sub
         YAxisMin = CDbl(tsnumGraphMin.Value)
         RedrawGraph()
 
@@ -832,6 +840,7 @@ Public Class frmMain
 
     Private Sub tsnumGraphMax_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsnumGraphMax.ValueChanged
 
+        If CDbl(tsnumGraphMax.Value) <= YAxisMin Then Exit Sub
         YAxisMax = CDbl(tsnumGraphMax.Value)
         RedrawGraph()
 

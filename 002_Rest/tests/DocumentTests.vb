@@ -37,11 +37,10 @@ Public Class DocumentTests
         Dim Invalid As String = TestHost.TempFile("rest")
         IO.File.WriteAllText(Invalid, "<Other/>")
         Dim Doc As New Document(New TestHost)
-        Doc.FileDocument.NewFile()
         Assert.Throws(Of InvalidRestFileException)(Sub() Doc.FileDocument.Open(Newer))
-        Assert.ThrowsAny(Of Exception)(Sub() Doc.FileDocument.Open(Invalid))
+        Assert.Throws(Of InvalidRestFileException)(Sub() Doc.FileDocument.Open(Invalid))
         Assert.Equal("", Doc.FileDocument.Filename)
-        ' The current document still tracks its changes.
+        ' The new document, as yet never opened or saved, still tracks its changes.
         Doc.Genes.Add(New Gene("A", Globals.RESTMode.REST_Standard))
         Assert.True(CType(Doc.FileDocument, Rest.Desktop.FileDocument).NeedsSave)
     End Sub
@@ -58,6 +57,11 @@ Public Class DocumentTests
         Assert.True(File.NeedsSave)
         File.NeedsSave = False
         Added.ControlCps.Add(1, 20)
+        Assert.True(File.NeedsSave)
+        Dim Replacement As New Gene("B", Globals.RESTMode.REST_Standard)
+        Doc.Genes(0) = Replacement
+        File.NeedsSave = False
+        Replacement.ControlCps.Add(1, 20)
         Assert.True(File.NeedsSave)
 
         Assert.Throws(Of Rest.Desktop.CancelException)(Sub() Doc.FileDocument.NewFile())

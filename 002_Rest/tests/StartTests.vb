@@ -16,6 +16,17 @@ Public Class StartTests
             Untitled.Show()
             Assert.Equal("Untitled Document - REST 2009 V2.0.0", Untitled.Text)
         End Using
+        ' A file that cannot be opened is reported, and the window starts untitled; the timer
+        ' answers the message.
+        Using Missing As New frmMain With {.ParamInitialFilename = TestHost.TempFile("rest")}, Closer As New Timer With {.Interval = 100, .Enabled = True}
+            AddHandler Closer.Tick, Sub()
+                                        For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                            If Open.Modal Then Open.Close()
+                                        Next
+                                    End Sub
+            Missing.Show()
+            Assert.Equal("Untitled Document - REST 2009 V2.0.0", Missing.Text)
+        End Using
     End Sub
 
     <Fact>
