@@ -24,6 +24,7 @@ Public Class ListsMathTests
         Assert.Equal(4, Pivot.Lists.BinarySearch(Sorted, 9.0))
         ' No exact match: the position of a neighbour, as REST's percentiles take it.
         Assert.Equal(3, Pivot.Lists.BinarySearch(Sorted, 6.0, True))
+        Assert.Equal(-1, Pivot.Lists.BinarySearch(Sorted, 6.0))
     End Sub
 
     <Fact>

@@ -81,6 +81,31 @@ Public Class SqlTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Fails on the first row, keeping the reader it was given.
+    ''' </summary>
+    Private Class FailingFactory
+        Implements IDataClassFactory
+        Public Reader As SqlClient.SqlDataReader
+
+        Public Function MakeObjectFromRow(ByVal DataReader As SqlClient.SqlDataReader) As Object Implements IDataClassFactory.MakeObjectFromRow
+            Reader = DataReader
+            Throw New InvalidOperationException()
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub ProcedureReaderIsClosedWhenARowFails()
+        Dim Server As New TdsListener
+        Server.AddColumn("id", 7)
+        Dim Factory As New FailingFactory
+        Using Connection As New SqlClient.SqlConnection(Server.ConnectionString)
+            Connection.Open()
+            Assert.Throws(Of InvalidOperationException)(Function() Query.ProcedureToObjects(Connection, "list", Factory, Nothing, New SqlClient.SqlParameter() {}))
+            Assert.True(Factory.Reader.IsClosed)
+        End Using
+    End Sub
+
     Private Shared Function Rendered(ByVal Condition As FieldCondition) As String
         Condition.SetDataObject(GetType(Person))
         Return Condition.Render()
@@ -92,7 +117,7 @@ Public Class SqlTests
         Assert.Equal("active = 1", Rendered(New EqualityCondition("Active", True)))
         Assert.Equal("born >= '2009-01-02 00:00:00'", Rendered(New OperatorCondition("Born", New Date(2009, 1, 2), ">=")))
         Assert.Equal("country_id = 5", Rendered(New EqualityCondition("CountryId", 5)))
-        Assert.Equal("country_id = 0", Rendered(New EqualityCondition("CountryId", System.Data.SqlTypes.SqlInt32.Null)))
+        Assert.Throws(Of Exception)(Function() New EqualityCondition("CountryId", System.Data.SqlTypes.SqlInt32.Null))
         Assert.Throws(Of ConditionException)(Function() New EqualityCondition("FirstName", "Ann").Render())
         Assert.Throws(Of ConditionException)(Function() Rendered(New EqualityCondition("Missing", 1)))
         Assert.Throws(Of ConditionException)(Function() Rendered(New EqualityCondition("Height", 1.5)))
@@ -103,9 +128,9 @@ Public Class SqlTests
         Dim Both As New ConditionSet(JoinTypes.WithOr)
         Both.Items.Add(New LiteralCondition("a = 1"))
         Both.Items.Add(New LiteralCondition(""))
-        Both.Items.Add(New NotCondition(New LiteralCondition("b = 2")))
-        Assert.Equal("((a = 1) or (not b = 2))", Both.Render())
-        Assert.Equal(" where ((a = 1) or (not b = 2))", Both.RenderWithWhere())
+        Both.Items.Add(New NotCondition(New LiteralCondition("b = 2 or c = 3")))
+        Assert.Equal("((a = 1) or (not (b = 2 or c = 3)))", Both.Render())
+        Assert.Equal(" where ((a = 1) or (not (b = 2 or c = 3)))", Both.RenderWithWhere())
         Dim One As New ConditionSet(JoinTypes.WithAnd)
         One.Items.Add(New LiteralCondition("a = 1"))
         Assert.Equal("(a = 1)", One.Render())

@@ -12,6 +12,9 @@ Public Class UrlClientTests
         Assert.Equal("http://host/app/page.aspx?a=1&b=x+y&c=%26%3d", Address.ToString())
         Assert.Equal(Address.ToString(), New Url(Address.ToSystemUri()).ToString())
         Assert.Equal("page.aspx", New Url("page.aspx").ToString())
+        Dim Loose As New Url("page.aspx?a=1&&flag&")
+        Assert.Equal("1", Loose.Parameters("a"))
+        Assert.Equal("", Loose.Parameters("flag"))
     End Sub
 
     <Fact>
@@ -32,8 +35,14 @@ Public Class UrlClientTests
         Dim Box As New UI.WebControls.TextBox With {.ID = "Box"}
         Client.RegisterEnterKeypressHandler(Box, Button)
         Assert.Equal("javascript:if (event.keyCode == 13){document.getElementById('Go').click();return false;};", Box.Attributes("onkeypress"))
-        Client.AddValueEnumeration(Button, Box, New Double() {0, 10, 0}, New CompareTypes() {CompareTypes.LessThan, CompareTypes.GreaterThan, CompareTypes.Equal}, New Pivot.Sql.Conditions.JoinTypes() {Pivot.Sql.Conditions.JoinTypes.WithOr, Pivot.Sql.Conditions.JoinTypes.WithAnd, Pivot.Sql.Conditions.JoinTypes.WithOr}, "Sure?", EventTypes.Change)
-        Assert.Equal("javascript:if(Box.value < 0 || Box.value > 10 && Box.value == 0){if( confirm('Sure?')){return 1;}else{Box.value = '';return 0;}} else {return 1;}", Button.Attributes("onchange"))
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Client.AddValueEnumeration(Button, Box, New Double() {0, 10.5, 0}, New CompareTypes() {CompareTypes.LessThan, CompareTypes.GreaterThan, CompareTypes.Equal}, New Pivot.Sql.Conditions.JoinTypes() {Pivot.Sql.Conditions.JoinTypes.WithOr, Pivot.Sql.Conditions.JoinTypes.WithAnd, Pivot.Sql.Conditions.JoinTypes.WithOr}, "Sure?", EventTypes.Change)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+        Assert.Equal("javascript:if(Box.value < 0 || Box.value > 10.5 && Box.value == 0){if( confirm('Sure?')){return 1;}else{Box.value = '';return 0;}} else {return 1;}", Button.Attributes("onchange"))
         Assert.Equal("document.getElementById('Box')", Client.GetReference("Box"))
     End Sub
 

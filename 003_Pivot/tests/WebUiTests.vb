@@ -91,4 +91,11 @@ Public Class WebUiTests
         Assert.True(Page.ClientScript.IsClientScriptBlockRegistered(GetType(Example.DefaultPage), "SetVisibleHide()"))
     End Sub
 
+    <Fact>
+    Public Sub GridStateFromThePageLeavesNoRowInEditWhenUnsaved()
+        Dim Grid As New Pivot.WebUi.Controls.LightDataGrid With {.ID = "Grid", .EditItemIndex = 2}
+        Grid.LoadViewStateInPage(New UI.StateBag())
+        Assert.Equal(-1, Grid.EditItemIndex)
+    End Sub
+
 End Class

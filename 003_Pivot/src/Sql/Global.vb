@@ -201,6 +201,9 @@ Namespace Sql
                 Result = DataReaderToArrayList(Rdr, DataClassFactory)
             Catch ex As SqlClient.SqlException
                 Throw New DBException(ex, CustomErrors)
+            Finally
+                ' Runs even when MakeObjectFromRow throws partway through the rows.
+                If Rdr IsNot Nothing Then Rdr.Close()
             End Try
             Return Result
         End Function
@@ -267,8 +270,10 @@ Namespace Lists
                         Return CInt(.Current)
                     End If
                 Loop
-                ' With no exact match this returns the last position examined, not -1.
-                Return CInt(.Current)
+                ' With no exact match this returns the last position examined when a closest match
+                ' is asked for, else -1.
+                If ReturnClosestMatch Then Return CInt(.Current)
+                Return -1
             End With
         End Function
 

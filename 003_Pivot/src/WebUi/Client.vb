@@ -69,7 +69,7 @@ Public Class Client
 				Case CompareTypes.LessThanEqual : FunctionLine = FunctionLine & "<= "
 				Case CompareTypes.NotEqual : FunctionLine = FunctionLine & "!= "
 			End Select
-			FunctionLine = FunctionLine & CStr(Val)
+			FunctionLine = FunctionLine & Val.ToString(System.Globalization.CultureInfo.InvariantCulture)
 			If i <> TestValues.Length - 1 Then
 				If JoinType(i) = Pivot.Sql.Conditions.JoinTypes.WithAnd Then
 					FunctionLine = FunctionLine & " && "

@@ -55,11 +55,13 @@ Public Class Url
         If Parts.Length > 1 Then
             ' Only the text between the first and second ? is read.
             Dim Query As String = Url.Split("?"c)(1)
-            Dim Pairs() As String = Query.Split("&"c)
+            ' Empty pairs, as from a doubled or trailing &, are skipped.
+            Dim Pairs() As String = Query.Split(New Char() {"&"c}, StringSplitOptions.RemoveEmptyEntries)
             For Each Pair As String In Pairs
-                ' Each pair must contain =; only values are URL-decoded, names stay as written.
+                ' A pair without = has an empty value; only values are URL-decoded, names stay as
+                ' written.
                 Dim NameValue() As String = Pair.Split("="c)
-                Dim Value As String = HttpUtility.UrlDecode(NameValue(1))
+                Dim Value As String = If(NameValue.Length > 1, HttpUtility.UrlDecode(NameValue(1)), "")
                 ' Add keeps repeated names; ToString then writes their values comma-joined in one
                 ' pair.
                 Parameters.Add(NameValue(0), Value)

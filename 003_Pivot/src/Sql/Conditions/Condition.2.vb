@@ -112,7 +112,7 @@ Namespace Sql.Conditions
 
 		Public Sub New(ByVal Name As String, ByVal Value As Object)
 			MyBase.New(Name, Value)
-			If Value Is DBNull.Value And TypeOf (Value) Is System.Data.SqlTypes.SqlInt32 Then
+			If TypeOf (Value) Is System.Data.SqlTypes.SqlInt32 AndAlso Value.IsNull Then
 				Throw New System.Exception("EqualityCondition doesn't handle NULL integer fields properly at this time (Field: " & Name & ")")
 			End If
 		End Sub

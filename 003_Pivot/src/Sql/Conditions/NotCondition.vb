@@ -18,7 +18,8 @@ Namespace Sql.Conditions
             If Where = "" Then
                 Return ""
             End If
-            Return "not " & Where
+            ' Bracketed, so "not" covers every test joined in the inner text.
+            Return "not (" & Where & ")"
         End Function
 
     End Class

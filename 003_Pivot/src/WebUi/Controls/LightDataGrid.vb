@@ -18,9 +18,9 @@ Public Class LightDataGrid
     End Sub
 
     Public Sub LoadViewStateInPage(ByVal ViewState As System.Web.UI.StateBag)
-        ' ClientID in the key lets several grids share one StateBag; a missing entry converts to
-        ' 0.
-        Me.EditItemIndex = ViewState("DataGridState" & Me.ClientID & "EditItemIndex")
+        ' ClientID in the key lets several grids share one StateBag. A missing edit index leaves no
+        ' row in edit (-1); a missing page index converts to 0.
+        Me.EditItemIndex = If(ViewState("DataGridState" & Me.ClientID & "EditItemIndex"), -1)
         Me.CurrentPageIndex = ViewState("DataGridState" & Me.ClientID & "CurrentPageIndex")
     End Sub
 

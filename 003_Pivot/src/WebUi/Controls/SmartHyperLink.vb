@@ -107,7 +107,7 @@ Public Class SmartHyperLink
             Return CBool(ViewState("CancelLink"))
         End Get
         Set(ByVal Value As Boolean)
-            NavigateUrl = "#Cancel"
+            If Value Then NavigateUrl = "#Cancel"
             ViewState("CancelLink") = Value
         End Set
     End Property

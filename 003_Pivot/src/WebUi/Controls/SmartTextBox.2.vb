@@ -74,7 +74,7 @@ Public Class DateBox
     Protected Overrides Sub Render(ByVal writer As System.Web.UI.HtmlTextWriter)
         Dim calendar As String = "<a href=""javascript:showCalendarControl(document.getElementById('" & ClientID & "'))" & _
             """id=""" & ClientID & "_ahref" & _
-             """><img border=0 src=""../PivotControls/calendar_down.png"" width=""15px"" height=""16px"" style=""margin-right:5px"" id=""" & _
+             """><img border=0 src=""" & AppPath() & "PivotControls/calendar_down.png"" width=""15px"" height=""16px"" style=""margin-right:5px"" id=""" & _
             CalendarClientId & """ /></a>"
         ' Disabled boxes show the short date or N/A, with the input still rendered inside a hidden
         ' span.
