@@ -64,11 +64,11 @@ Namespace Sql.Conditions
 
 		Protected ReadOnly Property TypeName() As String
 			Get
-				Dim Property1 As PropertyInfo = DataObject.GetProperty(Name, BindingFlags.Instance Or BindingFlags.Public)
-				If Property1 Is Nothing Then
+				Dim FieldProperty As PropertyInfo = DataObject.GetProperty(Name, BindingFlags.Instance Or BindingFlags.Public)
+				If FieldProperty Is Nothing Then
 					Throw New ConditionException("Couldn't find type " & Name & " in class " & DataObject.Name & ".")
 				End If
-				Return Property1.PropertyType.Name
+				Return FieldProperty.PropertyType.Name
 			End Get
 		End Property
 

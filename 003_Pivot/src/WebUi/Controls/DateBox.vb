@@ -102,7 +102,7 @@ Public Class DateBox
     ''' Maps the interface's Text to the TextBox Text; private, so it is reached only through
     ''' IValidateControl.
     ''' </summary>
-    Private ReadOnly Property Text1() As String Implements WebUi.Controls.IValidateControl.Text
+    Private ReadOnly Property IValidateControl_Text() As String Implements WebUi.Controls.IValidateControl.Text
         Get
             Return Text
         End Get
