@@ -18,8 +18,7 @@ Namespace Algorithm
 
         ReadOnly Property CurrentUnrounded() As Double
             Get
-                Dim HalfWay As Double = (_Top + _Bottom) / 2
-                Return HalfWay
+                Return (_Top + _Bottom) / 2
             End Get
         End Property
 
@@ -27,8 +26,7 @@ Namespace Algorithm
             Get
                 ' Rounded to a multiple of MinStep, to even: Bottom 0, Top 10, MinStep 2 gives 5/2
                 ' = 2.5, then 2, so 4.
-                Dim ReturnValue As Double = System.Math.Round(Me.CurrentUnrounded / _MinStep) * _MinStep
-                Return ReturnValue
+                Return System.Math.Round(Me.CurrentUnrounded / _MinStep) * _MinStep
             End Get
         End Property
 
@@ -46,15 +44,13 @@ Namespace Algorithm
 
         ReadOnly Property Steps() As Integer
             Get
-                Dim Ret As Integer = _Steps
-                Return Ret
+                Return _Steps
             End Get
         End Property
 
         Function AtEnd() As Boolean
             ' With MinStep 0 this is never true, and the rounded properties divide by zero.
-            Dim TooSmallForHalving As Boolean = System.Math.Abs(_Top - _Bottom) < _MinStep
-            Return TooSmallForHalving
+            Return System.Math.Abs(_Top - _Bottom) < _MinStep
         End Function
 
         Sub SelectTop()

@@ -5,7 +5,7 @@ Imports System.Data.SqlTypes
 Namespace Sql
 	Public Class Convert
 
-#Region "From CVB to database value"
+#Region "From VB to database value"
 		''' <summary>
 		''' DateTime cannot be Nothing, so this compares against its default value; that default
 		''' goes to SQL as NULL, and ParameterDate and ReadDateNull use the same convention.

@@ -71,7 +71,7 @@ Friend Module Globals
     End Function
 
     Function FromXmlBoolean(ByVal Rhs As String) As Boolean
-        Return IIf(Rhs = "True", True, False)
+        Return Rhs = "True"
     End Function
 #End Region
 

@@ -77,42 +77,42 @@ Namespace Xml
 
 		Public Sub WriteElement(ByVal Tag As String, ByVal Value As MarshalledValue)
 			' WriteElementString escapes the text, so callers pass plain values, not markup.
-			j.WriteElementString(Tag, Value.AsXmlText())
+			InnerWriter.WriteElementString(Tag, Value.AsXmlText())
 		End Sub
 
 		Public Sub WriteElement(ByVal Tag As String, ByVal Value As Boolean)
-			j.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
+			InnerWriter.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
 		End Sub
 
 		Public Sub WriteElement(ByVal Tag As String, ByVal Value As Double)
-			j.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
+			InnerWriter.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
 		End Sub
 
 		Public Sub WriteElement(ByVal Tag As String, ByVal Value As String)
-			j.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
+			InnerWriter.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
 		End Sub
 
 		Public Sub WriteElement(ByVal Tag As String, ByVal Value As DateTime)
-			j.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
+			InnerWriter.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
 		End Sub
 
 		Public Sub WriteElement(ByVal Tag As String, ByVal Value As Double())
-			j.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
+			InnerWriter.WriteElementString(Tag, New MarshalledValue(Value).AsXmlText())
 		End Sub
 
 		Public Sub WriteStartElement(ByVal Tag As String)
-			j.WriteStartElement(Tag)
+			InnerWriter.WriteStartElement(Tag)
 		End Sub
 
 		Public Sub WriteEndElement()
-			j.WriteEndElement()
+			InnerWriter.WriteEndElement()
 		End Sub
 
 		''' <summary>
 		''' Exposes the inner writer for calls not wrapped here. Writes made through it go into the
 		''' same output stream as the writes made by this class.
 		''' </summary>
-		Public ReadOnly Property j() As System.Xml.XmlWriter
+		Public ReadOnly Property InnerWriter() As System.Xml.XmlWriter
 			Get
 				Return _InnerWriter
 			End Get

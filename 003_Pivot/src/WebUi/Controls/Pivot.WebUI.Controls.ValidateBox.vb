@@ -170,7 +170,7 @@ Public Class ValidateBox
     ''' <summary>
     ''' Private so that Text reaches IValidateControl without a second public member.
     ''' </summary>
-    Private ReadOnly Property _Text() As String Implements IValidateControl.Text
+    Private ReadOnly Property IValidateControl_Text() As String Implements IValidateControl.Text
         Get
             Return Text
         End Get

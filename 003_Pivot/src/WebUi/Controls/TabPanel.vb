@@ -106,16 +106,16 @@ Namespace WebUi.Controls
 			Dim i As Integer
 			For i = 0 To Tabs.Count - 1
 				If Tabs.Item(i).ContentsId = eventArgument Then
-					Dim EventArgs As New BeforeClickEventArgs()
-					EventArgs.Selected = CType(Tabs.Item(i), TabPanelEntry)
-					RaiseEvent BeforeClick(EventArgs)
-					If EventArgs.Cancel Then
+					Dim BeforeArgs As New BeforeClickEventArgs()
+					BeforeArgs.Selected = CType(Tabs.Item(i), TabPanelEntry)
+					RaiseEvent BeforeClick(BeforeArgs)
+					If BeforeArgs.Cancel Then
 						Exit For
 					End If
 					ActiveTabIndex = i
-					Dim EventArgs1 As New AfterClickEventArgs()
-					EventArgs1.Selected = ActiveTab
-					RaiseEvent AfterClick(EventArgs1)
+					Dim AfterArgs As New AfterClickEventArgs()
+					AfterArgs.Selected = ActiveTab
+					RaiseEvent AfterClick(AfterArgs)
 					Exit Sub
 				End If
 			Next i
@@ -155,18 +155,17 @@ Namespace WebUi.Controls
 				End If
 			Next ControlCandidate
 			MyBase.RenderChildren(writer)
-			Dim ControlCandidate2 As System.Web.UI.Control
 			' Restores every child after rendering. Otherwise a child left with Visible = False
 			' would make a later call throw at the visibility check.
-			For Each ControlCandidate2 In Controls
-				ControlCandidate2.Visible = True
+			For Each ControlCandidate In Controls
+				ControlCandidate.Visible = True
 
-				If TypeOf ControlCandidate2 Is System.Web.UI.WebControls.WebControl Then
-					CType(ControlCandidate2, System.Web.UI.WebControls.WebControl).Attributes.Item("style") = ""
-				ElseIf TypeOf ControlCandidate2 Is IWebControlContainer Then
-					CType(ControlCandidate2, IWebControlContainer).ChildContainer.Attributes.Item("style") = ""
+				If TypeOf ControlCandidate Is System.Web.UI.WebControls.WebControl Then
+					CType(ControlCandidate, System.Web.UI.WebControls.WebControl).Attributes.Item("style") = ""
+				ElseIf TypeOf ControlCandidate Is IWebControlContainer Then
+					CType(ControlCandidate, IWebControlContainer).ChildContainer.Attributes.Item("style") = ""
 				End If
-			Next ControlCandidate2
+			Next ControlCandidate
 		End Sub
 	End Class
 End Namespace
