@@ -70,13 +70,13 @@ Public Class ChartRenderer
           )
           Dim GeneValue As Double = Gene.Expression(GenesResults.NormFactor)
           Dim Series As TeeChart.ISeries = Chart.Series(Chart.SeriesCount - 1)
-          Dim BoxPlot As TeeChart.IBoxPlotSeries = Chart.Series(Chart.SeriesCount - 1).asBoxPlot
+          Dim BoxPlot As TeeChart.IBoxPlotSeries = Series.asBoxPlot
 
           ' Colours cycle, so with 15 entries the 16th plotted gene gets red again.
           BoxPlotSetUp(Series, Colors(GeneIndex Mod Colors.Length))
           ' The median is the 0.5 frequency value, the box runs from the 0.25 to the 0.75 value,
           ' and the whiskers run from 0.0 to 1.0.
-          BoxPlotSetValues(Series, GenesResults.FrequencyValue(Gene, 0.5), GenesResults.FrequencyValue(Gene, 0.25), GenesResults.FrequencyValue(Gene, 0.75), GenesResults.FrequencyValue(Gene, 1.0), GenesResults.FrequencyValue(Gene, 0.0), GeneMin, GeneMax)
+          BoxPlotSetValues(Series, GenesResults.FrequencyValue(Gene, Rest.GenesResults.CriticalMedian), GenesResults.FrequencyValue(Gene, 0.25), GenesResults.FrequencyValue(Gene, 0.75), GenesResults.FrequencyValue(Gene, Rest.GenesResults.CriticalMax), GenesResults.FrequencyValue(Gene, Rest.GenesResults.CriticalMin), GeneMin, GeneMax)
           ' Boxes sit at 1..n, so the bottom axis range 0..n+1 leaves one unit of space at each
           ' end.
           BoxPlot.Position = GeneIndex + 1
@@ -144,7 +144,7 @@ Public Class ChartRenderer
     BoxPlot.ExtrOut.Visible = False
   End Sub
 
-  Private Sub BoxPlotSetValues(ByVal Series As TeeChart.ISeries, ByVal Median As Double, ByVal BoxTop As Double, ByVal BoxBottom As Double, ByVal WhiskerTop As Double, ByVal WhiskerBottom As Double, ByRef MinScale As Double, ByRef MaxScale As Double)
+  Private Sub BoxPlotSetValues(ByVal Series As TeeChart.ISeries, ByVal Median As Double, ByVal LowerQuartile As Double, ByVal UpperQuartile As Double, ByVal WhiskerTop As Double, ByVal WhiskerBottom As Double, ByRef MinScale As Double, ByRef MaxScale As Double)
     Series.Marks.Visible = False
     ' The four points bracket the whiskers with 5% extra at each end, so the series' values reach
     ' slightly past them. Marks and extreme outliers stay hidden.
@@ -154,8 +154,8 @@ Public Class ChartRenderer
     Series.Add(WhiskerBottom * 0.95, "", ColorToUInt32(Color.Black))
     Dim BoxPlot As TeeChart.IBoxPlotSeries = Series.asBoxPlot
     BoxPlot.Median = Median
-    BoxPlot.Quartile1 = BoxTop
-    BoxPlot.Quartile3 = BoxBottom
+    BoxPlot.Quartile1 = LowerQuartile
+    BoxPlot.Quartile3 = UpperQuartile
     BoxPlot.AdjacentPoint1 = 2
     BoxPlot.AdjacentPoint3 = 1
     ' MinScale and MaxScale are passed by reference and only ever widen across genes.
@@ -169,7 +169,7 @@ Public Class ChartRenderer
   ''' 16711680.
   ''' </summary>
   Private Function ColorToUInt32(ByVal Color As Color) As UInt32
-    Return UInt32.Parse(CStr(Color.R + Color.G * 256 + Color.B * 65536))
+    Return CUInt(Color.R + Color.G * 256 + Color.B * 65536)
   End Function
 
   ''' <summary>

@@ -20,8 +20,8 @@ Public Class ExpressionResults
 
     Private Function GeneStandardErrorRange(ByVal Gene As Gene) As String
         ' The 15.9% and 84.1% quantiles bracket the central 68.2%, about one standard error either
-        ' side under a normal distribution. The lower value equals 1 - 0.841.
-        Return FormatExpression(GenesResults.FrequencyValue(Gene, 0.15899999999999997)) & " - " & FormatExpression(GenesResults.FrequencyValue(Gene, 0.841))
+        ' side under a normal distribution.
+        Return FormatExpression(GenesResults.FrequencyValue(Gene, Rest.GenesResults.CriticalLowerStdError)) & " - " & FormatExpression(GenesResults.FrequencyValue(Gene, Rest.GenesResults.CriticalUpperStdError))
     End Function
 
     Private Function GenerateOverview() As ResultGrid
@@ -71,8 +71,8 @@ Public Class ExpressionResults
                 grid.AddData("Std. Error", GeneStandardErrorRange(gene))
 
                 ' The 2.5% and 97.5% quantiles bound the central 95% of the distribution.
-                Dim min As Double = GenesResults.FrequencyValue(gene, 0.025)
-                Dim max As Double = GenesResults.FrequencyValue(gene, 0.975)
+                Dim min As Double = GenesResults.FrequencyValue(gene, Rest.GenesResults.CriticalLower95)
+                Dim max As Double = GenesResults.FrequencyValue(gene, Rest.GenesResults.CriticalUpper95)
 
                 grid.AddData("95% C.I.", FormatExpression(min) & " - " & FormatExpression(max))
 
@@ -89,7 +89,7 @@ Public Class ExpressionResults
 
     Private Function BriefDescription(ByVal Gene As Gene, ByVal PValue As Double) As String
         ' Only p < 0.05 gives a result. An expression below 1 gives DOWN, and 1 or above gives UP.
-        If (PValue < 0.05) Then
+        If (PValue < Rest.GenesResults.Alpha5Percent) Then
             If Gene.Expression(GenesResults.NormFactor) < 1 Then
                 Return "DOWN"
             Else
@@ -102,7 +102,7 @@ Public Class ExpressionResults
 
     Private Function ExtendedDescriptionMean(ByVal Gene As Gene, ByVal PValue As Double) As String
         ' An empty return tells GenerateInterpretation to skip the mean line for this gene.
-        If (PValue > 0.05) Then
+        If (PValue > Rest.GenesResults.Alpha5Percent) Then
             Return ""
         End If
 
@@ -112,7 +112,7 @@ Public Class ExpressionResults
     End Function
 
     Private Function ExtendedDescriptionHypothesis(ByVal Gene As Gene, ByVal PValue As Double) As String
-        Return String.Format("{0} sample group is {1}different to control group. P(H1)={2}", Gene.Name, IIf(PValue > 0.05, "not ", ""), Format(PValue, "0.000"))
+        Return String.Format("{0} sample group is {1}different to control group. P(H1)={2}", Gene.Name, IIf(PValue > Rest.GenesResults.Alpha5Percent, "not ", ""), Format(PValue, "0.000"))
     End Function
 
     Private Function GenerateInterpretation() As ResultGrid

@@ -138,10 +138,10 @@ Partial Public Class ctlGeneSetup
     End Sub
 
     Private Sub ValidateWorksheet(ByVal Worksheet As ctlFlexCellGrid)
-        For CP As Integer = 1 To Worksheet.Rows - 1
-            For STD As Integer = 1 To Worksheet.Cols - 1
-                If Worksheet.Cell(CP, STD).Text <> "" And Not IsNumeric(Worksheet.Cell(CP, STD).Text) Then
-                    Throw New System.Exception(Worksheet.Cell(CP, STD).Text & " is not a valid value.")
+        For Row As Integer = 1 To Worksheet.Rows - 1
+            For Col As Integer = 1 To Worksheet.Cols - 1
+                If Worksheet.Cell(Row, Col).Text <> "" And Not IsNumeric(Worksheet.Cell(Row, Col).Text) Then
+                    Throw New System.Exception(Worksheet.Cell(Row, Col).Text & " is not a valid value.")
                 End If
             Next
         Next
@@ -151,11 +151,11 @@ Partial Public Class ctlGeneSetup
         Dim List As RestList
         Dim Target As RestList
         Dim Cell As FlexCell.Cell
-        For tCounter As Integer = 0 To Targets.Length - 1
-            Target = Targets(tCounter)
+        For Index As Integer = 0 To Targets.Length - 1
+            Target = Targets(Index)
             List = New RestList()
             For Row As Integer = 1 To Worksheet.Rows - 1
-                Cell = Worksheet.Cell(Row, tCounter + 1)
+                Cell = Worksheet.Cell(Row, Index + 1)
                 ' Empty rows are skipped, so the list keeps the original row numbers as keys, gaps
                 ' included.
                 If Cell.Text <> "" Then
@@ -173,11 +173,11 @@ Partial Public Class ctlGeneSetup
 #Region "Form Events"
     Private Sub txtEfficiency_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtEfficiency.TextChanged
         Try
-            Dim Effic As Double = IIf(txtEfficiency.Text <> "", txtEfficiency.Text, 0)
+            Dim Efficiency As Double = IIf(txtEfficiency.Text <> "", txtEfficiency.Text, 0)
             ' The valid range is 0 to 1 inclusive, and an empty box counts as 0. Non-numeric text
             ' fails the conversion and the Catch shows the warning.
-            lblEfficiencyWarning.Visible = Not (Effic >= 0 And Effic <= 1)
-            lblEfficiencyWarning.Text = Effic & " is an invalid efficiency. Must be between " & 0 & " and " & 1 & "."
+            lblEfficiencyWarning.Visible = Not (Efficiency >= MIN_EFFICIENCY_WARNING And Efficiency <= MAX_EFFICIENCY_WARNING)
+            lblEfficiencyWarning.Text = Efficiency & " is an invalid efficiency. Must be between " & MIN_EFFICIENCY_WARNING & " and " & MAX_EFFICIENCY_WARNING & "."
         Catch
             lblEfficiencyWarning.Visible = True
         End Try
