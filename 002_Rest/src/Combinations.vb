@@ -9,18 +9,18 @@ Public Class Combinations
     For i = 1 To Size
       Result *= i
     Next
-    Return CDec(Result)
+    Return Result
   End Function
 
   Public Shared Function Permutations(ByVal Size As Integer, ByVal ChooseLength As Integer) As Decimal
-    Return CDec(Factorial(Size) / Factorial(Size - ChooseLength))
+    Return Factorial(Size) / Factorial(Size - ChooseLength)
   End Function
 
   ''' <summary>
   ''' Choose(5, 2) = 120 / (2 * 6) = 10.
   ''' </summary>
   Public Shared Function Choose(ByVal Size As Integer, ByVal ChooseLength As Integer) As Decimal
-    Return CDec(Factorial(Size) / (Factorial(ChooseLength) * Factorial(Size - ChooseLength)))
+    Return Factorial(Size) / (Factorial(ChooseLength) * Factorial(Size - ChooseLength))
   End Function
 
 End Class

@@ -62,13 +62,13 @@ Public Class Document
     Private Sub PerformOpen(ByVal Filename As String)
         Dim doc As New VersionedXmlDocument
         doc.Load(Filename)
-        Dim e As New CompatibilityEngine
+        Dim engine As New CompatibilityEngine
         ' create a new "parser" from the CompatibilityEngine
         ' and apply the transformer to the input xml to create a new xml
-        Dim newXml As XmlDocument = e.Parse(doc)
+        Dim newXml As XmlDocument = engine.Parse(doc)
 
-        Dim p As New Pivot.Xml.Node(newXml.OuterXml)
-        Dim root As Pivot.Xml.Node = p.Child("Rest")
+        Dim node As New Pivot.Xml.Node(newXml.OuterXml)
+        Dim root As Pivot.Xml.Node = node.Child("Rest")
 
         If root Is Nothing Then
             Throw New Exception("Invalid file format.")

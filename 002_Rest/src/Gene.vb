@@ -163,7 +163,7 @@ Public Class Gene
         Dim Intercept, RValue As Double
         Try
             If Not Stats.LineOfBestFit(Pivot.Lists.ToDoubleArray(Xs), Pivot.Lists.ToDoubleArray(Ys), Slope, Intercept, RValue) Then Return False
-        Catch ex As Stats.InvalidLineOfBestFixException
+        Catch ex As Stats.InvalidLineOfBestFitException
             Return False
         End Try
         Return Slope <> 0 AndAlso Not Double.IsNaN(Slope) AndAlso Not Double.IsInfinity(Slope)

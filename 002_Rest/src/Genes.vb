@@ -107,17 +107,17 @@ Public Class Genes
                 Message = "Warning: Gene data is incomplete. Cannot generate results without a complete data set. " & vbNewLine & "Different number of " & CpsOrTO & "'s in gene '" & Item.Name & "'"
                 Return True
             End If
-            Dim ControlCp, SampleCp, StandardCp, ControlTO, SampleTO As Long
+            Dim ControlCp, SampleCp, StandardCp, ControlTO, SampleTO As Integer
             For Each ControlCp In FirstExisting.ControlCps.Rows
-                If Not Item.ControlCps.RowExists(CInt(ControlCp)) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Control " & ControlCp & " " & CpsOrTO & " is required in gene '" & Item.Name & "'" : Return True
+                If Not Item.ControlCps.RowExists(ControlCp) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Control " & ControlCp & " " & CpsOrTO & " is required in gene '" & Item.Name & "'" : Return True
             Next
             For Each SampleCp In FirstExisting.SampleCps.Rows
-                If Not Item.SampleCps.RowExists(CInt(SampleCp)) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Sample " & SampleCp & " " & CpsOrTO & " is required in gene '" & Item.Name & "'" : Return True
+                If Not Item.SampleCps.RowExists(SampleCp) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Sample " & SampleCp & " " & CpsOrTO & " is required in gene '" & Item.Name & "'" : Return True
             Next
             Select Case Mode
                 Case Globals.RESTMode.REST_Standard
                     For Each StandardCp In Item.StandardCps.Rows
-                        If Not Item.StandardConcentrations.RowExists(CInt(StandardCp)) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Standard concentrations must have matching Cp in gene '" & Item.Name & "'" : Return True
+                        If Not Item.StandardConcentrations.RowExists(StandardCp) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Standard concentrations must have matching Cp in gene '" & Item.Name & "'" : Return True
                     Next
                     ' The loop above finds concentrations missing for a Cp. This count check also
                     ' catches concentrations that have no Cp.
@@ -125,11 +125,11 @@ Public Class Genes
                 Case Globals.RESTMode.REST_RG
 
                     For Each ControlTO In Item.ControlCps.Rows
-                        If Not Item.RGControlAmps.RowExists(CInt(ControlTO)) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Control " & ControlTO & " amplification is required in gene '" & Item.Name & "'" : Return True
+                        If Not Item.RGControlAmps.RowExists(ControlTO) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Control " & ControlTO & " amplification is required in gene '" & Item.Name & "'" : Return True
                     Next
                     If Item.ControlCps.Count <> Item.RGControlAmps.Count Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Control amplifications must have a matching take offs in gene '" & Item.Name & "'" : Return True
                     For Each SampleTO In Item.SampleCps.Rows
-                        If Not Item.RGSampleAmps.RowExists(CInt(SampleTO)) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Sample " & SampleTO & " amplification is required in gene '" & Item.Name & "'" : Return True
+                        If Not Item.RGSampleAmps.RowExists(SampleTO) Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Sample " & SampleTO & " amplification is required in gene '" & Item.Name & "'" : Return True
                     Next
                     If Item.SampleCps.Count <> Item.RGSampleAmps.Count Then Message = "Warning: Gene data is incomplete. Providing a complete data set will improve the accuracy of your result. " & vbNewLine & "Sample amplifications must have matching take offs in gene '" & Item.Name & "'" : Return True
 
@@ -225,8 +225,8 @@ Public Class Genes
 
             ' Rows come from the original set, where every gene has a value, so the Item lookups
             ' below find a value in each gene of the clone.
-            Dim Housekeeping As Integer() = GetRowsNoGapsAtAll(Genes.RowType.Control)
-            Dim GOI As Integer() = GetRowsNoGapsAtAll(Genes.RowType.Sample)
+            Dim ControlRows As Integer() = GetRowsNoGapsAtAll(Genes.RowType.Control)
+            Dim SampleRows As Integer() = GetRowsNoGapsAtAll(Genes.RowType.Sample)
 
             Dim AllValues As New Hashtable
             For Each Item As Gene In NewDataSet
@@ -234,11 +234,11 @@ Public Class Genes
                 ' Control and sample values go into one pool, so the shuffle can move a control
                 ' value into a sample slot and the other way round.
                 Dim StoredValues As New ArrayList
-                For Each Cp As Integer In Housekeeping
+                For Each Cp As Integer In ControlRows
                     StoredValues.Add(Item.ControlCps.Item(Cp))
                 Next
 
-                For Each Cp As Integer In GOI
+                For Each Cp As Integer In SampleRows
                     StoredValues.Add(Item.SampleCps.Item(Cp))
                 Next
                 AllValues.Add(Item, StoredValues)
@@ -251,8 +251,8 @@ Public Class Genes
                 Item.ControlCps.RaiseListChangedEvents = False
             Next
 
-            Dim CountControl As Integer = Housekeeping.GetLength(0)
-            Dim CountSample As Integer = GOI.GetLength(0)
+            Dim CountControl As Integer = ControlRows.GetLength(0)
+            Dim CountSample As Integer = SampleRows.GetLength(0)
             Dim CpValues As ArrayList, RandomIndex As Integer
 
             For I As Integer = 0 To CountControl - 1
@@ -311,12 +311,12 @@ Public Class Genes
         For RowNumber As Integer = MinRowNumber To MaxRowNumber
             Dim IsGap As Boolean = False
 
-            For Each GN As Gene In Me
+            For Each Gene As Gene In Me
                 Select Case type
                     Case RowType.Control
-                        If Not GN.ControlCps.RowExists(RowNumber) Then IsGap = True : Exit For
+                        If Not Gene.ControlCps.RowExists(RowNumber) Then IsGap = True : Exit For
                     Case RowType.Sample
-                        If Not GN.SampleCps.RowExists(RowNumber) Then IsGap = True : Exit For
+                        If Not Gene.SampleCps.RowExists(RowNumber) Then IsGap = True : Exit For
                 End Select
             Next
 
@@ -348,12 +348,12 @@ Public Class Genes
             End Select
 
             If Not IsGap Then
-                For Each GN As Gene In Me.Housekeepers
+                For Each Housekeeper As Gene In Me.Housekeepers
                     Select Case type
                         Case RowType.Control
-                            If Not GN.ControlCps.RowExists(RowNumber) Then IsGap = True : Exit For
+                            If Not Housekeeper.ControlCps.RowExists(RowNumber) Then IsGap = True : Exit For
                         Case RowType.Sample
-                            If Not GN.SampleCps.RowExists(RowNumber) Then IsGap = True : Exit For
+                            If Not Housekeeper.SampleCps.RowExists(RowNumber) Then IsGap = True : Exit For
                     End Select
                 Next
             End If

@@ -155,7 +155,6 @@ Public Class GenesResults
         If Not Me._Normalisation Then Return 1
         Dim elements As New ArrayList
         Dim gene As Gene
-        Dim housekeepers As ArrayList = SpecifiedGenes.Housekeepers
         For Each gene In SpecifiedGenes.Housekeepers
             elements.Add(gene.IntermediateConcentration)
         Next
@@ -183,7 +182,7 @@ Public Class GenesResults
     ''' </summary>
     Private Function FrequencyPercentile(ByVal Gene As Gene, ByVal Value As Double) As Double
         Dim pop() As Double = CType(Me.Populations.Item(Gene), Double())
-        Return CDbl(Lists.BinarySearch(pop, Value, True) / pop.Length)
+        Return Lists.BinarySearch(pop, Value, True) / pop.Length
     End Function
 
     Public Function PValueGreaterThan(ByVal Gene As Gene, ByVal Value As Double) As Double
@@ -283,18 +282,18 @@ Public Class GenesResults
             ' the shuffled gene is credited to the real gene at the same index.
             For Each rg In randomGenes
                 If Not (rg.IsEmpty) Then
-                    Dim Amplection As Double = CDbl(_GeneAmplifications(rg.Name))
+                    Dim Amplification As Double = CDbl(_GeneAmplifications(rg.Name))
                     If rg.ControlCps.Count > 0 And rg.SampleCps.Count > 0 Then
                         Dim ID As Double = CalculateNormFactorForGenes(randomGenes)
 
-                        Dim sampleExp As Double = (Amplection ^ ((rg.AverageControlCp) - rg.AverageSampleCp)) / ID
+                        Dim randomExp As Double = (Amplification ^ ((rg.AverageControlCp) - rg.AverageSampleCp)) / ID
                         ' Observed ratio of the real gene, normalised with the unshuffled
                         ' housekeepers.
-                        Dim randomExp As Double = Me.Genes(G).Expression(actualNormFactor)
+                        Dim observedExp As Double = Me.Genes(G).Expression(actualNormFactor)
 
                         ' Comparing absolute logs makes the test two-sided. 0.25 counts as more
                         ' extreme than 2 because |ln 0.25| = 1.39 > |ln 2| = 0.69.
-                        If Math.Abs(System.Math.Log(sampleExp)) > Math.Abs(System.Math.Log(randomExp)) Then
+                        If Math.Abs(System.Math.Log(randomExp)) > Math.Abs(System.Math.Log(observedExp)) Then
                             genescount(Me.Genes(G)) += 1 ' count the number of control samples that are within the observed difference
                         End If
                         genesrepeats(Me.Genes(G)) += 1 ' keep track of the number of times this gene is visited
@@ -369,17 +368,17 @@ Public Class GenesResults
                 [set] = New Double(GetIterations() - 1) {}
                 Dim control As Integer
                 Dim sample As Integer
-                Dim c As Double
-                Dim rcontrol As Integer
-                Dim rsample As Integer, controlRow As Integer, sampleRow As Integer
-                Dim sl As Double
-                For rcontrol = 0 To GetIterations() - 1
-                    c = Choose(controlCps, control)
-                    sl = Choose(sampleCps, sample)
+                Dim controlCp As Double
+                Dim iteration As Integer
+                Dim controlRow As Integer, sampleRow As Integer
+                Dim sampleCp As Double
+                For iteration = 0 To GetIterations() - 1
+                    controlCp = Choose(controlCps, control)
+                    sampleCp = Choose(sampleCps, sample)
                     ' Row numbers are one greater than the zero-based index into the Items arrays.
                     sampleRow = sample + 1
                     controlRow = control + 1
-                    [set](rcontrol) = (CDbl(_GeneAmplifications(gene.Name)) ^ (c - sl)) / CalculateNormFactorByIndex(controlRow, sampleRow)
+                    [set](iteration) = (CDbl(_GeneAmplifications(gene.Name)) ^ (controlCp - sampleCp)) / CalculateNormFactorByIndex(controlRow, sampleRow)
                 Next
             End If
 

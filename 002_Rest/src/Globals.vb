@@ -9,8 +9,8 @@ Public Module Globals
     ''' </summary>
     Function AppDir() As IO.DirectoryInfo
         If _AppDir Is Nothing Then
-            Dim ApFI As New FileInfo(System.Windows.Forms.Application.ExecutablePath)
-            _AppDir = ApFI.Directory
+            Dim ExecutableFile As New FileInfo(System.Windows.Forms.Application.ExecutablePath)
+            _AppDir = ExecutableFile.Directory
         End If
         Return _AppDir
     End Function

@@ -45,7 +45,7 @@ Public Class Report
 
             Dim doc As New FarEdgeLibrary.HtmlDoc
             doc.BeginDoc("REST 2009 - Relative Expression Report")
-            doc.BodyText(String.Concat("<link rel=""stylesheet"" href=""stylesheet.css"" />"))
+            doc.BodyText("<link rel=""stylesheet"" href=""stylesheet.css"" />")
             doc.BeginBody()
 
             WriteDocumentHeading(doc)

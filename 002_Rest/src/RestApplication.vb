@@ -7,9 +7,9 @@ Public Module RestApplication
     
     Public ReadOnly Property ProductVersion() As String
         Get
-            Dim v As String = _assembly.GetName.Version.ToString()
-            Dim a As String() = v.Split(New Char(){"."c})
-            Return String.Join(".", a, 0, 3)
+            Dim Version As String = _assembly.GetName.Version.ToString()
+            Dim Parts As String() = Version.Split(New Char(){"."c})
+            Return String.Join(".", Parts, 0, 3)
         End Get
     End Property
 

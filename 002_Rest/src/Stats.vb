@@ -8,7 +8,7 @@ Public Class Stats
     ''' <summary>
     ''' Thrown when a fit cannot give a reliable gradient; the given message is returned as Message.
     ''' </summary>
-    Public Class InvalidLineOfBestFixException : Inherits Exception
+    Public Class InvalidLineOfBestFitException : Inherits Exception
         Private ReadOnly _Message As String
         Public Sub New(ByVal Message As String)
             _Message = Message
@@ -190,7 +190,7 @@ Public Class Stats
         ' DET is n times SXX and is zero when all x are equal; e.g. x = 2, 2 gives 2*8 - 16 = 0.
         DET = intN * SumXX - SumX ^ 2
         'Issue a warning if SXX is zero
-        If Math.Round(DET, 5) = 0 Then Throw New InvalidLineOfBestFixException("Gradient")
+        If Math.Round(DET, 5) = 0 Then Throw New InvalidLineOfBestFitException("Gradient")
 
         ' e.g. points (1,1), (2,3), (3,5) give M = (66 - 54) / (42 - 36) = 2 and B = 3 - 2*2 = -1.
         M = (intN * SumXY - SumX * SumY) / DET
@@ -221,12 +221,12 @@ Public Class Stats
             End If
         End If
 
-        'No need to test the accuracy of the LOBF when we have to points
-        '(because a line joining two points needn't have integer gradiaent)
+        'No need to test the accuracy of the LOBF when we have two points
+        '(because a line joining two points needn't have integer gradient)
         If UBound(InKnownXs) + 1 > 2 And Math.Round(dblSXX, 3) <> 0 Then
             'try to catch rounding errors
             If Math.Abs((dblSXY / dblSXX) - M) >= 0.0001 Then
-                Throw New InvalidLineOfBestFixException("Gradient inaccuracy error.")
+                Throw New InvalidLineOfBestFitException("Gradient inaccuracy error.")
             End If
         End If
 
@@ -337,14 +337,14 @@ Public Class Stats
         ' Only -127 to 128 are accepted; e.g. -5 gives (Not 5) + 1 = 251.
         If Value > &H80 Or Value < -&H7F Then Throw New Exception("Unable to calculate the complement of " & Value)
 
-        Dim sngRes As Byte
+        Dim Complement As Byte
         If Value >= 0 Then
             Return CByte(Value)
         Else
-            sngRes = CByte(-Value)
-            sngRes = Not sngRes
-            sngRes += 1
-            Return sngRes
+            Complement = CByte(-Value)
+            Complement = Not Complement
+            Complement += 1
+            Return Complement
         End If
     End Function
 
@@ -369,8 +369,7 @@ Public Class Stats
         Dim Span1 As Double = From2 - From1
         Dim Span2 As Double = To2 - To1
 
-        Dim dblRes As Double = To1 + (From - From1) * (Span2 / Span1)
-        Return dblRes
+        Return To1 + (From - From1) * (Span2 / Span1)
     End Function
 
     ''' <summary>

@@ -42,10 +42,10 @@ Public Class TableRenderer
         Worksheet.Range(0, 0, Worksheet.Rows - 1, Worksheet.Cols - 1).ClearAll()
         Worksheet.Cols = 10
 
-        Dim CurrentRowIndex As Long = 0
+        Dim CurrentRowIndex As Integer = 0
         CurrentRowIndex += 1
 
-        With Cell(CInt(CurrentRowIndex), 1)
+        With Cell(CurrentRowIndex, 1)
             .Text = "Relative Expression Results"
             .FontSize = 16
             .FontBold = True
@@ -61,11 +61,11 @@ Public Class TableRenderer
             ' 1 to 7.
             For Each Line As String In Warnings.Split(Chr(13))
                 CurrentRowIndex += 1
-                With Cell(CInt(CurrentRowIndex), 1)
+                With Cell(CurrentRowIndex, 1)
                     .Text = Line
                     .ForeColor = Color.Red
                 End With
-                Worksheet.Range(CInt(CurrentRowIndex), 1, CInt(CurrentRowIndex), 7).Merge()
+                Worksheet.Range(CurrentRowIndex, 1, CurrentRowIndex, 7).Merge()
             Next
         End If
 
@@ -80,7 +80,7 @@ Public Class TableRenderer
             Dim NonNormalisedResults As New ExpressionResults(Genes.NonNormalised, False)
 
             CurrentRowIndex += 1
-            Dim Renderer As New ResultGridFlexCellRenderer(Worksheet, CInt(CurrentRowIndex), 1)
+            Dim Renderer As New ResultGridFlexCellRenderer(Worksheet, CurrentRowIndex, 1)
 
             Renderer.Render(Results.Overview)
             ' Each increment leaves one blank row between sections.

@@ -11,7 +11,7 @@ Public Class ctlGeneData
     End Class
 #End Region
 #Region "EventHandlers"
-    Private Sub ctlGene_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ctlGeneData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Load also runs inside the designer, so the grid setup is skipped there.
         If Me.DesignMode Then
             Exit Sub
@@ -19,7 +19,7 @@ Public Class ctlGeneData
         SetEnterKeyMoveTo(New ctlFlexCellGrid() {wrkControl, wrkSample})
 
     End Sub
-    Private Sub ctlGene_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ctlGeneData_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         wrkControl.Height = (grpValues.Height - wrkControl.Top - 10)
         wrkSample.Height = wrkControl.Height
     End Sub

@@ -54,7 +54,7 @@
         Me.mnuFileSep1 = New System.Windows.Forms.MenuItem
         Me.mnuFileSaveAs = New System.Windows.Forms.MenuItem
         Me.mnuFileReport = New System.Windows.Forms.MenuItem
-        Me.munFilePrintChart = New System.Windows.Forms.MenuItem
+        Me.mnuFilePrintChart = New System.Windows.Forms.MenuItem
         Me.mnuFilePrintTable = New System.Windows.Forms.MenuItem
         Me.mnuFileSave = New System.Windows.Forms.MenuItem
         Me.mnuMainMenu = New System.Windows.Forms.MainMenu(Me.components)
@@ -454,10 +454,10 @@
         Me.mnuFileReport.Index = 5
         Me.mnuFileReport.Text = "&Report..."
         '
-        'munFilePrintChart
+        'mnuFilePrintChart
         '
-        Me.munFilePrintChart.Index = 7
-        Me.munFilePrintChart.Text = "Print &Chart..."
+        Me.mnuFilePrintChart.Index = 7
+        Me.mnuFilePrintChart.Text = "Print &Chart..."
         '
         'mnuFilePrintTable
         '
@@ -476,7 +476,7 @@
         'mnuFile
         '
         Me.mnuFile.Index = 0
-        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFileNew, Me.mnuFileOpen, Me.mnuFileSave, Me.mnuFileSaveAs, Me.mnuFileSep1, Me.mnuFileReport, Me.mnuFilePrintTable, Me.munFilePrintChart, Me.MenuItem2, Me.mnuOptions, Me.mnuFileSep2, Me.mnuFileExit})
+        Me.mnuFile.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFileNew, Me.mnuFileOpen, Me.mnuFileSave, Me.mnuFileSaveAs, Me.mnuFileSep1, Me.mnuFileReport, Me.mnuFilePrintTable, Me.mnuFilePrintChart, Me.MenuItem2, Me.mnuOptions, Me.mnuFileSep2, Me.mnuFileExit})
         Me.mnuFile.Text = "&File"
         '
         'mnuFileNew
@@ -827,7 +827,7 @@
     Friend WithEvents mnuFileSep1 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuFileSaveAs As System.Windows.Forms.MenuItem
     Friend WithEvents mnuFileReport As System.Windows.Forms.MenuItem
-    Friend WithEvents munFilePrintChart As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFilePrintChart As System.Windows.Forms.MenuItem
     Friend WithEvents mnuFilePrintTable As System.Windows.Forms.MenuItem
     Friend WithEvents mnuFileSave As System.Windows.Forms.MenuItem
     Friend WithEvents mnuMainMenu As System.Windows.Forms.MainMenu

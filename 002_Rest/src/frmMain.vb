@@ -296,7 +296,7 @@ Public Class frmMain
 
     End Sub
 
-    Private Sub munFilePrintChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles munFilePrintChart.Click
+    Private Sub mnuFilePrintChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFilePrintChart.Click
 
         If Not EnsureUpToDate() Then Exit Sub
         ' Renders the grid and the chart if the Results and Graph tabs have not done it yet.
@@ -393,23 +393,23 @@ Public Class frmMain
     Public Shared Sub Open()
 
         'Make form and display
-        Dim ffMain As New frmMain
-        ffMain.ShowDialog()
+        Dim MainForm As New frmMain
+        MainForm.ShowDialog()
 
     End Sub
 
     Public Shared Sub Open(ByVal Filename As String)
 
         'Make form and display
-        Dim ffMain As New frmMain
-        ffMain.ParamInitialFilename = Filename
-        ffMain.ShowDialog()
+        Dim MainForm As New frmMain
+        MainForm.ParamInitialFilename = Filename
+        MainForm.ShowDialog()
 
     End Sub
 
     Public Function PromptChooseToSaveDocument(ByVal CurrentFilename As String) As Rest.Desktop.IFileDocumentHost.SaveResponse Implements Rest.Desktop.IFileDocumentHost.PromptChooseToSaveDocument
 
-        Dim Result As MsgBoxResult = MsgBox("Save changes to " & CurrentFilename & "? ", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question)
+        Dim Result As MsgBoxResult = MsgBox("Save changes to " & CurrentFilename & "? ", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
 
         ' Translates the message box answer into the host's save response.
         Dim Available As New Hashtable
@@ -591,8 +591,7 @@ Public Class frmMain
 
     Private Function UserAccepts() As Boolean
 
-        Dim Result As Boolean = IIf(MsgBox("This will clear all existing data. Continue?", MsgBoxStyle.YesNo, "Change mode") = MsgBoxResult.Yes, True, False)
-        Return Result
+        Return MsgBox("This will clear all existing data. Continue?", MsgBoxStyle.YesNo, "Change mode") = MsgBoxResult.Yes
 
     End Function
 
