@@ -22,6 +22,9 @@ Public Class ListsMathTests
     Public Sub BinarySearchFindsInSortedArrays()
         Dim Sorted As Double() = {1, 3, 5, 7, 9, 11, 13}
         Assert.Equal(4, Pivot.Lists.BinarySearch(Sorted, 9.0))
+        ' The halving ends on the first and the last item before comparing them.
+        Assert.Equal(0, Pivot.Lists.BinarySearch(Sorted, 1.0))
+        Assert.Equal(6, Pivot.Lists.BinarySearch(Sorted, 13.0))
         ' No exact match: the position of a neighbour, as REST's percentiles take it.
         Assert.Equal(3, Pivot.Lists.BinarySearch(Sorted, 6.0, True))
         Assert.Equal(-1, Pivot.Lists.BinarySearch(Sorted, 6.0))

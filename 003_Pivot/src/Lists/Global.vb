@@ -56,9 +56,9 @@ Namespace Lists
                         Return CInt(.Current)
                     End If
                 Loop
-                ' With no exact match this returns the last position examined when a closest match
-                ' is asked for, else -1.
-                If ReturnClosestMatch Then Return CInt(.Current)
+                ' The halving ends on an item at either end before comparing it. The last position
+                ' examined is returned when it holds Sought or a closest match is asked for, else -1.
+                If ReturnClosestMatch OrElse [Sought] = List.GetValue(CInt(.Current)) Then Return CInt(.Current)
                 Return -1
             End With
         End Function
